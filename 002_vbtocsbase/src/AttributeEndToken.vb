@@ -1,0 +1,39 @@
+''' <summary>
+''' Closing angle bracket of a VB attribute block, emitted as the C# "]".
+''' </summary>
+Public Class AttributeEndToken
+    Inherits SpecialCharacterToken
+    Public Overrides Function IsAttributeEndToken() As Boolean
+        Return True
+    End Function
+    Public Sub New()
+        MyBase.new()
+    End Sub
+    Public Sub New(ByVal logicalLineTokenCollection As LogicalLineTokenCollection, ByVal logicalLineIndex As Integer)
+        MyBase.New(logicalLineTokenCollection, logicalLineIndex)
+    End Sub
+    Public Overrides ReadOnly Property Keyword() As String
+        Get
+            Return "> >"
+        End Get
+    End Property
+
+    Public Overrides ReadOnly Property ToCSharp() As String
+        Get
+            Return "]"
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' Value is the single character "&gt;" while Keyword is "&gt; &gt;"; assigned values are
+    ''' ignored.
+    ''' </summary>
+    Public Overrides Property Value() As String
+        Get
+            Return ">"
+        End Get
+        Set(ByVal Value As String)
+
+        End Set
+    End Property
+End Class

@@ -1,0 +1,108 @@
+Public Class CompilerErrorCS1545
+    Inherits CompilerError
+    Public Sub New()
+        MyBase.new()
+    End Sub
+    Public Sub New(ce As CodeDom.Compiler.CompilerError, project As VBProjectFile)
+        MyBase.new(ce, project)
+    End Sub
+
+    ''' <summary>
+    ''' Turns an indexer-style "[...]" after the column into a call with parentheses. If there is no
+    ''' bracket, or no dot before it, the base fix is used.
+    ''' </summary>
+    Protected Overrides Function FixLine() As String
+        'get the bit after the column in question
+        Dim after As String
+        Dim c As Char
+        Dim i, n As Integer
+        Dim r As String
+        Dim bracket As Integer
+
+        after = LineAfterColumn()
+        'look for the open bracket
+        'to find where to stick the open paren
+        n = InStr(after, "[")
+        If n = 0 Then
+            Return MyBase.FixLine()
+        End If
+
+        ' n is 1-based from InStr, so after(n) is the 0-based character just past the bracket.
+        Mid(after, n, 1) = "("
+        bracket = 0
+        ' Nested brackets raise the count. The first "]" that takes it to -1 is the match, and Mid
+        ' needs the 1-based i + 1.
+        For i = n To after.Length - 1
+            c = after(i)
+            If c = "["c Then
+                bracket += 1
+            End If
+            If c = "]"c Then
+                bracket -= 1
+                If bracket = -1 Then
+                    'must be closing paren
+                    Mid(after, i + 1, 1) = ")"
+                    Exit For
+                End If
+            End If
+        Next
+
+        'ought to look left to see whether it's an external reference
+        i = -1
+        ' The end value is fixed when the loop starts, so after the loop n is again the bracket's
+        ' position. i only records whether a dot came before it.
+        For n = 0 To n - 1
+            c = after(n)
+            If c = "."c Then
+                'the char after this is where we need to
+                'stick our method access
+                i = n + 1
+            End If
+        Next
+        If i = -1 Then
+            Return MyBase.FixLine()
+        End If
+
+        'so can do the insertion
+        r = LineBeforeColumn() & Left(after, n - 1) & "." & GetAccessorMethodName() & "("
+        r = r & Right(after, after.Length - n)
+
+        Fixed = True
+        Return r
+    End Function
+
+    Private Function GetAccessorMethodName() As String
+        Dim s As String
+        Dim n As Integer
+
+        s = ErrorText()
+        ' Returns "" when the error text lacks this marker.
+        n = InStr(s, "accessor methods '")
+        If n = 0 Then
+            Return ""
+        End If
+        ' 18 is the length of "accessor methods '", so s starts just after the quote.
+        s = Mid(s, n + 18)
+        'might be an open paren
+        n = InStr(s, "(")
+        If n > 0 Then
+            s = Left(s, n - 1)
+        End If
+
+        Do
+            n = InStr(s, ".")
+            If n <= 0 Then
+                Exit Do
+            End If
+
+            s = Right(s, s.Length - n)
+        Loop
+
+        Return s
+
+    End Function
+
+    Public Overrides Function ErrorNumber() As String
+        Return "CS1545"
+    End Function
+End Class

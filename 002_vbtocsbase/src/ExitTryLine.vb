@@ -1,0 +1,18 @@
+''' <summary>
+''' Exit Try. GeneratedLabel gives the label text, colon included.
+''' </summary>
+Public Class ExitTryLine
+    Inherits ExitAggregrateLine
+#Region "Constructors"
+    Public Sub New()
+    End Sub
+    Public Sub New(ByVal ul As UndefinedLine)
+        MyBase.New(ul)
+    End Sub
+#End Region
+#Region "ToCSharp"
+    Public Overloads Overrides Function GeneratedLabel() As String
+        Return "endOfTry:"
+    End Function
+#End Region
+End Class

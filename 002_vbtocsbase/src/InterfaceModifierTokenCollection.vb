@@ -1,0 +1,14 @@
+''' <summary>
+''' Modifier list for interface declarations, created by InterfaceLine.CreateModifierCollection.
+''' </summary>
+Public Class InterfaceModifierTokenCollection
+    Inherits ModifierTokenCollection
+
+    Public Sub New()
+        MyBase.New()
+    End Sub
+
+    Public Sub New(ByVal tokenCollection As TokenCollection, ByVal startIndex As Integer, ByVal endIndex As Integer)
+        MyBase.New(tokenCollection, startIndex, endIndex)
+    End Sub
+End Class

@@ -1,0 +1,13 @@
+''' <summary>
+''' Modifiers before Module, built by ModuleLine from a token range.
+''' </summary>
+Public Class ModuleModifierTokenCollection
+	Inherits ModifierTokenCollection
+	
+	Public Sub New()
+		MyBase.New()
+	End Sub
+	Public Sub New(ByVal tokenCollection As TokenCollection, ByVal startIndex As Integer, ByVal endIndex As Integer)
+		MyBase.New(tokenCollection, startIndex, endIndex)
+	End Sub
+End Class

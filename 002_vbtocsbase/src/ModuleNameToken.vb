@@ -1,0 +1,21 @@
+''' <summary>
+''' Name token of a Module declaration, built by ModuleLine.CreateNameToken.
+''' </summary>
+Public Class ModuleNameToken
+    Inherits AggregateNameToken
+
+    Public Sub New()
+        MyBase.New()
+    End Sub
+    Public Sub New(ByVal t As Token)
+        MyBase.New(t)
+    End Sub
+
+    Public Overrides Function IsModuleNameToken() As Boolean
+        Return True
+    End Function
+
+	Public Sub New(ByVal logicalLineTokenCollection As LogicalLineTokenCollection, ByVal logicalLineIndex As Integer, ByVal value As String)
+		MyBase.New(logicalLineTokenCollection, logicalLineIndex, value)
+    End Sub
+	End Class

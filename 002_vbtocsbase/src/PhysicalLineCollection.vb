@@ -1,0 +1,8 @@
+''' <summary>
+''' Line collection for physical source lines. It adds nothing to its base class.
+''' </summary>
+Public Class PhysicalLineCollection
+    Inherits LineCollection
+
+
+End Class

@@ -1,0 +1,29 @@
+''' <summary>
+''' Name token of a Sub declaration, created by SubLine.CreateNameToken.
+''' </summary>
+Public Class SubNameToken
+    Inherits RoutineNameToken
+
+
+    Public Sub New()
+        MyBase.New()
+    End Sub
+
+    Public Sub New(ByVal t As Token)
+        MyBase.New(t)
+    End Sub
+
+    Public Sub New( _
+        ByVal logicalLineTokenCollection As LogicalLineTokenCollection _
+        , ByVal logicalLineIndex As Integer _
+        , ByVal value As String _
+        )
+
+        MyBase.New(logicalLineTokenCollection, logicalLineIndex, value)
+    End Sub
+
+    Public Overrides Function IsSubNameToken() As Boolean
+        Return True
+    End Function
+
+End Class
