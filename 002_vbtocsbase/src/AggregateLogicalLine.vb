@@ -41,7 +41,7 @@ Public MustInherit Class AggregateLogicalLine
   ''' <summary>
   ''' Resolves the term against this block's own identifiers.
   ''' </summary>
-  Default Overridable ReadOnly Property ResolveTerm(ByVal term As Term, Optional ByVal identifier As String = "") As Boolean
+  Overridable ReadOnly Property ResolveTerm(ByVal term As Term, Optional ByVal identifier As String = "") As Boolean
     Get
       Return Me.Identifiers(term)
     End Get
@@ -76,7 +76,7 @@ Public MustInherit Class AggregateLogicalLine
 
       tc = MyBase.AllTokensOfType(type)
       For Each ll In Me.LogicalLines.Contents
-        For Each t In ll(type).Contents
+        For Each t In ll.AllTokensOfType(type).Contents
           tc.Add(t)
         Next t
       Next ll

@@ -40,13 +40,13 @@ Public Class ClassLine
 
 #Region " Properties "
 
-    Public Shadows ReadOnly Property Arguments() As ArgumentDefinitionCollection
+    Public Shadows ReadOnly Property Arguments() As ArgumentDefinitionCollection Implements IClassDefinition.Arguments
         Get
             Return MyBase.Arguments
         End Get
     End Property
 
-    Public Property References() As TermCollection
+    Public Property References() As TermCollection Implements IClassDefinition.References
         Get
             ' Created on first read, so the getter never returns Nothing.
             If IsNothing(m_References) Then
@@ -189,7 +189,7 @@ Public Class ClassLine
         End If
     End Sub
 
-    Public Overrides ReadOnly Property ResolveTerm(ByVal term As Term, Optional ByVal identifier As String = "") As Boolean
+    Public Overrides ReadOnly Property ResolveTerm(ByVal term As Term, Optional ByVal identifier As String = "") As Boolean Implements IClassDefinition.ResolveTerm
         Get
             Return Me.Name.ResolveTerm(term, identifier)
         End Get

@@ -27,7 +27,7 @@ Public Class CompilerErrorCS0165
         For Each Token In TargetLine.Tokens.Contents
             If Token.IsIdentifierReferenceToken Then
                 For Each Term In CType(Token, IdentifierToken).Terms.Contents
-                    If Term.NameWithPointersRemoved.ToUpper = VariableName Then
+                    If Term.Term.ToUpper = VariableName Then
                         If Not IsNothing(Term.Definition) Then
                             If Term.Definition.IsVariableNameToken Then
                                 Definition = CType(CType(Term.Definition, VariableNameToken).Definition, VariableDefinition)

@@ -65,8 +65,8 @@ Public Class ConditionalConstantLine
             Name = New ConditionalConstantNameToken(SecondLogicalToken)
 
             'now you need to spoon-feed the = sign
-            i = Me.Item(GetType(EqualsToken), 0)
-            ' Item returns -1 when the line has no EqualsToken, so parsing fails.
+            i = Me.IndexOfFirstTokenType(GetType(EqualsToken), 0)
+            ' IndexOfFirstTokenType returns -1 when the line has no EqualsToken, so parsing fails.
             If i = -1 Then
                 Return False
             End If

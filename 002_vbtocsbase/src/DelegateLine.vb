@@ -151,7 +151,7 @@ Public Class DelegateLine
             If u.LogicalTokenCount = 0 Then
                 Return False
             End If
-            Dim i As Integer = u.Tokens(GetType(DelegateToken), -1)
+            Dim i As Integer = u.Tokens.IndexOfFirstTokenType(GetType(DelegateToken), -1)
             If i = -1 Then
                 Return False
             End If

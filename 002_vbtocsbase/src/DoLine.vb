@@ -56,14 +56,14 @@ Public Class DoLine
         UntilCondition = Nothing
 
         'Create the while condition
-        Dim iWhileIndex As Integer = Me.Item(GetType(WhileToken), 0)
+        Dim iWhileIndex As Integer = Me.IndexOfFirstTokenType(GetType(WhileToken), 0)
         If iWhileIndex <> -1 Then
             ' The condition runs from the token after While to the end of the line.
             WhileCondition = New LogicalTokenCollection(Me.Tokens, iWhileIndex + 1, LastLogicalToken.LogicalLineIndex)
             Return True
         End If
         'Create the until condition
-        Dim iUntilRootIndex As Integer = Me.Item(GetType(UntilToken), 0)
+        Dim iUntilRootIndex As Integer = Me.IndexOfFirstTokenType(GetType(UntilToken), 0)
         If iUntilRootIndex <> -1 Then
             UntilCondition = New LogicalTokenCollection(Me.Tokens, iUntilRootIndex + 1, LastLogicalToken.LogicalLineIndex)
         End If

@@ -56,14 +56,14 @@ Public Class EventLine
         ' Needs at least the Event keyword and a name.
         If LogicalTokenCount < 2 Then Return False
         'Get modifiers
-        Dim iEventIndex As Integer = Me.Item(GetType(EventToken), 0)
+        Dim iEventIndex As Integer = Me.IndexOfFirstTokenType(GetType(EventToken), 0)
         ' Modifiers are the tokens before Event. The name is the token right after it.
         Me.Modifiers = New EventModifierTokenCollection(Tokens, FirstLogicalToken.LogicalLineIndex, iEventIndex - 1)
         'Grab name
         Me.Name = New EventNameToken(Tokens.Contents(iEventIndex + 1))
         'Grab argument definitions (or lack thereof)
         Me.Arguments = Nothing
-        Dim iFirstParenIndex As Integer = Me.Item(GetType(LeftParenToken), 0)
+        Dim iFirstParenIndex As Integer = Me.IndexOfFirstTokenType(GetType(LeftParenToken), 0)
         ' No parentheses means no arguments, which is still a success.
         If iFirstParenIndex = -1 Then Return True
         Dim iLastParenIndex As Integer = Me.IndexOfLastTokenType(GetType(RightParenToken))

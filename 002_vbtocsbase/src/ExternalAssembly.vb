@@ -38,7 +38,7 @@ Public Class ExternalAssembly
 
             ' An explicit identifier overrides the term's own text. An empty result fails at once.
             If identifier = "" Then
-                s = term.Value
+                s = term.Term
             Else
                 s = identifier
             End If
@@ -117,8 +117,8 @@ Public Class ExternalAssembly
                 ' Restores a namespace part's original casing when ShouldCorrectSpelling accepts
                 ' it. Only the first such part is applied.
                 For Each sTemp In sNamespaceArray
-                    If ShouldCorrectSpelling(sTemp, term.Value) Then
-                        term.Value = sTemp
+                    If ShouldCorrectSpelling(sTemp, term.Term) Then
+                        term.Term = sTemp
                         Exit For
                     End If
                 Next

@@ -29,7 +29,7 @@ Public MustInherit Class ExternalObject
         End Set
     End Property
     Private m_References As TermCollection
-    Public Overloads Overrides Property Id() As Integer
+    Public Overloads Overrides Property Id() As Integer Implements IIdentifierDefinition.Id
         Get
             Return MyBase.Id
         End Get
@@ -40,7 +40,7 @@ Public MustInherit Class ExternalObject
     Public Overrides Function IsExternalObject() As Boolean
         Return True
     End Function
-    Public Overloads Overrides Function IsClassNameToken() As Boolean
+    Public Overloads Overrides Function IsClassNameToken() As Boolean Implements IIdentifierDefinition.IsClassNameToken
         Return MyBase.IsClassNameToken
     End Function
     Public Overridable Property Terms() As TermCollection Implements IIdentifierDefinition.Terms
@@ -77,9 +77,9 @@ Public MustInherit Class ExternalObject
 
 
     ''' <summary>
-    ''' Implements IsFunctionName with the base routine-name test.
+    ''' Implements IsRoutineNameToken with the base routine-name test.
     ''' </summary>
-    Public Overloads Overrides Function IsRoutineNameToken() As Boolean Implements IIdentifierDefinition.IsFunctionName
+    Public Overloads Overrides Function IsRoutineNameToken() As Boolean Implements IIdentifierDefinition.IsRoutineNameToken
         Return MyBase.IsRoutineNameToken
     End Function
 
@@ -91,12 +91,12 @@ Public MustInherit Class ExternalObject
     ''' <summary>
     ''' Shadows the base member. Nothing resolves here unless a subclass overrides this.
     ''' </summary>
-    Public Overridable Shadows ReadOnly Property ResolveTerm(ByVal term As Term, Optional ByVal identifier As String = "") As Boolean
+    Public Overridable Shadows ReadOnly Property ResolveTerm(ByVal term As Term, Optional ByVal identifier As String = "") As Boolean Implements IIdentifierDefinition.ResolveTerm
         Get
             Return False
         End Get
     End Property
-    Public Overridable Function Description() As String
+    Public Overridable Function Description() As String Implements IIdentifierDefinition.Description
         Return ""
     End Function
     Public Overridable Function IsDefaultProperty() As Boolean Implements IIdentifierDefinition.IsDefaultProperty

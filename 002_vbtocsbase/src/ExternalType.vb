@@ -33,13 +33,13 @@ Public Class ExternalType
         Return True
     End Function
 
-    Public ReadOnly Property Name() As String Implements IClassDefinition.Name
+    Public ReadOnly Property Name() As String
         Get
             Return m_Type.Name
         End Get
     End Property
 
-    Public ReadOnly Property FullName() As String Implements IClassDefinition.FullName
+    Public ReadOnly Property FullName() As String
         Get
             Return m_Type.FullName
         End Get
@@ -66,7 +66,7 @@ Public Class ExternalType
                 endingTerm = t.Terms.Ubound
             End If
             Dim lookupName As String
-            lookupName = t(startingTerm, endingTerm)
+            lookupName = t.Name(startingTerm, endingTerm)
             If lookupName.Length = 0 Then
                 GetExternalObject = Nothing
                 Exit Property
@@ -133,12 +133,12 @@ Public Class ExternalType
             ' With an identifier, the full identifier is tried first and the bare term name is the
             ' fallback.
             If identifier = "" Then
-                externalObject = Me.GetExternalObject(term.TermName)
+                externalObject = Me.GetExternalObject(term.Term)
             Else
                 lookup = identifier
                 externalObject = Me.GetExternalObject(identifier)
                 If IsNothing(externalObject) Then
-                    externalObject = Me.GetExternalObject(term.TermName)
+                    externalObject = Me.GetExternalObject(term.Term)
                 End If
             End If
             If Not IsNothing(externalObject) AndAlso term.CanAssignDefinition(externalObject) Then
@@ -178,7 +178,7 @@ Public Class ExternalType
         End Set
     End Property
 
-    Public ReadOnly Property Self() As VBConverterObject Implements IClassDefinition.Self, IIdentifierDefinition.Self
+    Public ReadOnly Property Self() As VBConverterObject Implements IClassDefinition.Self
         Get
             Return Me
         End Get

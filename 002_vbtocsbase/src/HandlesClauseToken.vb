@@ -18,11 +18,11 @@ Public Class HandlesClauseToken
     End Sub
 
     Public Function EventName() As String
-        Return LastTerm.TermName
+        Return LastTerm.Term
     End Function
 
     Public Function VarName() As String
-        Return FirstTerm.TermName
+        Return FirstTerm.Term
     End Function
 
 End Class

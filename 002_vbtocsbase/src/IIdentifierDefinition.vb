@@ -19,4 +19,6 @@ Public Interface IIdentifierDefinition
   Function IsTypeWithDefaultProperty() As Boolean
   Property Id() As Integer
   Function IsTypeDefinition() As Boolean
+  Property Type() As IIdentifierDefinition
+  Default ReadOnly Property ResolveTerm(ByVal term As Term, Optional ByVal identifier As String = "") As Boolean
 End Interface

@@ -29,7 +29,7 @@ Public MustInherit Class IdentifierToken
     ''' Only named aggregate lines carry arguments. Anywhere else a new empty collection comes back
     ''' each call, so anything added to it is lost.
     ''' </summary>
-    Public ReadOnly Property Arguments() As ArgumentDefinitionCollection
+    Public ReadOnly Property Arguments() As ArgumentDefinitionCollection Implements IIdentifierDefinition.Arguments
         Get
             If LogicalLine.IsNamedAggregateLogicalLine() Then
                 Arguments = CType(LogicalLine, NamedAggregrateLogicalLine).Arguments
@@ -40,7 +40,7 @@ Public MustInherit Class IdentifierToken
     End Property
 
     Dim m_references As TermCollection
-    Public Property References() As TermCollection
+    Public Property References() As TermCollection Implements IIdentifierDefinition.References
         Get
             ' Created on first read, so the getter never returns Nothing, even after Nothing has
             ' been assigned.
@@ -55,7 +55,7 @@ Public MustInherit Class IdentifierToken
         End Set
     End Property
 
-    Public Overrides Property Id() As Integer
+    Public Overrides Property Id() As Integer Implements IIdentifierDefinition.Id
         Get
             Return MyBase.Id
         End Get
@@ -64,14 +64,14 @@ Public MustInherit Class IdentifierToken
         End Set
     End Property
 
-    Public Overridable Function IsTypeDefinition() As Boolean
+    Public Overridable Function IsTypeDefinition() As Boolean Implements IIdentifierDefinition.IsTypeDefinition
         IsTypeDefinition = False
     End Function
 
     ''' <summary>
     ''' True only for a property name whose PropertyLine has the Default modifier.
     ''' </summary>
-    Public Function IsDefaultProperty() As Boolean
+    Public Function IsDefaultProperty() As Boolean Implements IIdentifierDefinition.IsDefaultProperty
         With Me
             If .IsPropertyNameToken() Then
                 If CType(CType(Me, PropertyNameToken).LogicalLine, PropertyLine).Modifiers.IsDefault Then
@@ -86,7 +86,7 @@ Public MustInherit Class IdentifierToken
     ''' <summary>
     ''' This asks the resolved definition. A reference with no Definition gives False.
     ''' </summary>
-    Public Function IsTypeWithDefaultProperty() As Boolean
+    Public Function IsTypeWithDefaultProperty() As Boolean Implements IIdentifierDefinition.IsTypeWithDefaultProperty
         With Me
             If .IsIdentifierReferenceToken() Then
                 If Not IsNothing(CType(Me, IdentifierReferenceToken).Definition) Then
@@ -120,7 +120,7 @@ Public MustInherit Class IdentifierToken
         End Set
     End Property
 
-    Public Overrides Function IsClassNameToken() As Boolean
+    Public Overrides Function IsClassNameToken() As Boolean Implements IIdentifierDefinition.IsClassNameToken
         Return MyBase.IsClassNameToken()
     End Function
 
@@ -140,9 +140,9 @@ Public MustInherit Class IdentifierToken
 
             For i = startingTerm To endingTerm
                 If i = startingTerm Then
-                    Name = CType(Terms(i), Term).b
+                    Name = CType(Terms(i), Term).Term
                 Else
-                    Name = Name & "." & CType(Terms(i), Term).b
+                    Name = Name & "." & CType(Terms(i), Term).Term
                 End If
             Next i
         End Get
@@ -152,7 +152,7 @@ Public MustInherit Class IdentifierToken
         Get
             ' An empty first term marks a With member. Any other name falls through to the default
             ' False.
-            If CType(Terms(0), Term).b = "" Then Return True
+            If CType(Terms(0), Term).Term = "" Then Return True
         End Get
     End Property
 
@@ -210,7 +210,7 @@ Public MustInherit Class IdentifierToken
     End Property
 
     Dim m_Terms As TermCollection
-    Public Property Terms() As TermCollection
+    Public Property Terms() As TermCollection Implements IIdentifierDefinition.Terms
         Get
             Return m_Terms
         End Get
@@ -261,11 +261,11 @@ Public MustInherit Class IdentifierToken
         End Set
     End Property
 
-    Public Overrides Function IsVariableNameToken() As Boolean
+    Public Overrides Function IsVariableNameToken() As Boolean Implements IIdentifierDefinition.IsVariableNameToken
         Return MyBase.IsVariableNameToken()
     End Function
 
-    Public ReadOnly Property ModuleName() As String
+    Public ReadOnly Property ModuleName() As String Implements IIdentifierDefinition.ModuleName
         Get
             Dim containingLine As LogicalLine
 
@@ -285,11 +285,11 @@ Public MustInherit Class IdentifierToken
         End Get
     End Property
 
-    Public Function IsMethod() As Boolean
+    Public Function IsMethod() As Boolean Implements IIdentifierDefinition.IsMethod
         Return IsMethodNameToken()
     End Function
 
-    Public Overrides Function IsRoutineNameToken() As Boolean
+    Public Overrides Function IsRoutineNameToken() As Boolean Implements IIdentifierDefinition.IsRoutineNameToken
         IsRoutineNameToken = MyBase.IsRoutineNameToken()
     End Function
 
@@ -297,7 +297,7 @@ Public MustInherit Class IdentifierToken
     ''' No type means False. An ArrayList type counts as an array, as does any type that reports
     ''' IsArray itself.
     ''' </summary>
-    Public Overridable ReadOnly Property IsArray() As Boolean
+    Public Overridable ReadOnly Property IsArray() As Boolean Implements IIdentifierDefinition.IsArray
         Get
             Dim tType As IIdentifierDefinition
 
@@ -317,7 +317,7 @@ Public MustInherit Class IdentifierToken
     ''' definition, and aggregate names through their Type. Only then are the containers searched,
     ''' and the first match wins, so an earlier container hides the same name further on.
     ''' </summary>
-    Public Overloads Overridable ReadOnly Property ResolveTerm(ByVal term As Term, Optional ByVal identifier As String = "") As Boolean
+    Public Overloads Overridable ReadOnly Property ResolveTerm(ByVal term As Term, Optional ByVal identifier As String = "") As Boolean Implements IIdentifierDefinition.ResolveTerm
         Get
             Dim an As ArgumentDefinition
             Dim upperTerm As String
@@ -331,7 +331,7 @@ Public MustInherit Class IdentifierToken
             Dim pc As IClassDefinition
 
             ' VB names are not case sensitive, so names are compared upper-cased.
-            upperTerm = term.b.ToUpper()
+            upperTerm = term.Term.ToUpper()
 
             If IsVariableConstantNameToken() Then
                 vcnt = CType(Me, VariableConstantNameToken)
@@ -419,7 +419,7 @@ Public MustInherit Class IdentifierToken
                             ' Look in any superclasses for this variable.  IE if we match this
                             ' term then mark appropriately
                             While Not IsNothing(pc)
-                                If pc.Identifiers(term) Then
+                                If pc(term) Then
                                     Return True
                                 End If
 
@@ -434,7 +434,7 @@ Public MustInherit Class IdentifierToken
         End Get
     End Property
 
-    Public Overrides Function Description() As String
+    Public Overrides Function Description() As String Implements IIdentifierDefinition.Description
         Return MyBase.Description
     End Function
 

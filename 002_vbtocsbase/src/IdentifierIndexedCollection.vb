@@ -39,11 +39,11 @@ Public Class IdentifierIndexedCollection
     ' function to work correctly.
     ' </summary>
     ' <returns>True if a definition was assigned to the term, False otherwise.</returns>
-    Public ReadOnly Property ResolveTerm(ByVal term As Term, Optional ByVal namespaceString As String = "") As Boolean
+    Default Public ReadOnly Property ResolveTerm(ByVal term As Term, Optional ByVal namespaceString As String = "") As Boolean
         Get
             Dim definitionList As SameNamedIdentifierTokenCollection
             Dim definitionToken As IIdentifierDefinition
-            Dim key As String = term.TermName.ToUpper()
+            Dim key As String = term.Term.ToUpper()
 
             ' To avoid reconverting, we pass in the namespace string of the current
             ' scope. If we do have a namespace declaration, the identifier is looked

@@ -255,8 +255,8 @@ Public Class IdentifierReferenceToken
                     Dim definitionTerm As Term = Definition.Terms(j)
                     Dim currentTerm As Term = Terms(i)
 
-                    If ShouldCorrectSpelling(definitionTerm.Value, currentTerm.Value) Then
-                        currentTerm.Value = definitionTerm.Value
+                    If ShouldCorrectSpelling(definitionTerm.Term, currentTerm.Term) Then
+                        currentTerm.Term = definitionTerm.Term
                     End If
 
                 Next
@@ -285,7 +285,7 @@ Public Class IdentifierReferenceToken
 
         Try
 
-            If FirstTerm.Value.ToUpper = Project.RootNamespace.ToUpper Then
+            If FirstTerm.Term.ToUpper = Project.RootNamespace.ToUpper Then
 
                 Dim pos As Integer = InStr(Value, ".")
 
@@ -312,7 +312,7 @@ Public Class IdentifierReferenceToken
 
         Try
 
-            Dim firstTermUpper As String = FirstTerm.Value.ToUpper
+            Dim firstTermUpper As String = FirstTerm.Term.ToUpper
             Dim newLetter As String
 
             If firstTermUpper = "DATE" Then
@@ -371,7 +371,7 @@ Public Class IdentifierReferenceToken
                 Dim currentTerm As Term = Terms.Contents(i)
                 Dim previousTerm As Term = Terms.Contents(i - 1)
 
-                identifier &= "." & currentTerm.Value
+                identifier &= "." & currentTerm.Term
 
                 If Not currentTerm.IsResolved Then
                     If previousTerm.IsNamespace Then
@@ -476,7 +476,7 @@ Public Class IdentifierReferenceToken
 
             If leadingTerm.IsResolved Then Exit Sub
 
-            Dim firstTermUpper As String = leadingTerm.Value.ToUpper
+            Dim firstTermUpper As String = leadingTerm.Term.ToUpper
 
             ' An empty first term is a member access on a preceding expression, as in "f(x).Name".
             ' It takes the definition attached to that expression's ")".
@@ -612,7 +612,7 @@ Public Class IdentifierReferenceToken
 
                 For Each moduleDefinition As ModuleLine In containingNamespace.Modules.Contents
 
-                    If moduleDefinition(leadingTerm) Then
+                    If moduleDefinition.ResolveTerm(leadingTerm) Then
                         leadingTerm.ResolutionType = ResolutionType.MODULE_IDENTIFIER
                         Exit Sub
                     End If
@@ -626,7 +626,7 @@ Public Class IdentifierReferenceToken
 
                 ' Classes are keyed by upper-case name. On a match, the term's spelling may also
                 ' be corrected to the declared one.
-                If containingNamespace.Classes.ContainsKey(firstTermUpper) Then
+                If containingNamespace.Classes.Contains(firstTermUpper) Then
 
                     Dim name As AggregateNameToken = DirectCast(containingNamespace.Classes.Item(firstTermUpper), ClassLine).Name
 
@@ -634,7 +634,7 @@ Public Class IdentifierReferenceToken
                         leadingTerm.Definition = name
                         leadingTerm.ResolutionType = ResolutionType.CONTAINING_NAMESPACE_CLASS
                         If ShouldCorrectSpelling(name.Value, firstTermUpper) Then
-                            leadingTerm.Value = name.Value
+                            leadingTerm.Term = name.Value
                         End If
                         Exit Sub
                     End If
@@ -655,7 +655,7 @@ Public Class IdentifierReferenceToken
             ' On a match, the term is rewritten as that namespace.
             For Each importDefinition As String In File.AllImportDefinitions
 
-                firstTermUpper = importDefinition & "." & leadingTerm.Value
+                firstTermUpper = importDefinition & "." & leadingTerm.Term
 
                 For Each reference As AssemblyReference In Project.References.Contents
 
@@ -690,7 +690,7 @@ Public Class IdentifierReferenceToken
             If leadingTerm.Token.Project.Identifiers(leadingTerm) Then Exit Sub
 
             If tryQualifyingWithImports Then
-                VBConverterObject.RaiseConversionEvent(ConversionEventType.CannotResolveFirstTerm, leadingTerm, Nothing, "First Term " & leadingTerm.Value & " Not Resolved")
+                VBConverterObject.RaiseConversionEvent(ConversionEventType.CannotResolveFirstTerm, leadingTerm, Nothing, "First Term " & leadingTerm.Term & " Not Resolved")
             End If
 
         Catch e As System.Exception

@@ -84,7 +84,7 @@ Public Class InterfaceLine
             ToCSharp = ""
 
             If modifierString.Length > 0 Then
-                ToCSharp = modifierString & Space(1)
+                ToCSharp = modifierString & Strings.Space(1)
             End If
 
             ToCSharp = ToCSharp & "interface " & CType(Name, IdentifierToken).ToCSharp

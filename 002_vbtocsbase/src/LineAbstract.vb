@@ -19,8 +19,8 @@ Public MustInherit Class LineAbstract
     Public Sub New(ByVal vbFile As VBFile, ByVal tokens As TokenCollection)
         Me.File = vbFile
         ' The line takes the result of CopyContents, not the caller's collection.
-        Tokens.Contents = tokens.CopyContents
-        Tokens.Line = Me
+        Me.Tokens.Contents = tokens.CopyContents
+        Me.Tokens.Line = Me
     End Sub
 
 #Region "accessors"

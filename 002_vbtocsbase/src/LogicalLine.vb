@@ -295,7 +295,7 @@ Public MustInherit Class LogicalLine
         End Get
     End Property
 
-    Public ReadOnly Property IndexOfFirstTokenType(ByVal tokenType As System.Type, Optional ByVal startIndex As Integer = 0) As Integer
+    Default Public ReadOnly Property IndexOfFirstTokenType(ByVal tokenType As System.Type, Optional ByVal startIndex As Integer = 0) As Integer
         Get
             Return Me.Tokens.IndexOfFirstTokenType(tokenType, startIndex)
         End Get

@@ -84,14 +84,14 @@ Public Class LoopLine
         UntilCondition = Nothing
 
         ''while
-        Dim whileIndex As Integer = Me.Index(GetType(WhileToken), 0)
+        Dim whileIndex As Integer = Me.IndexOfFirstTokenType(GetType(WhileToken), 0)
         If whileIndex <> -1 Then
             WhileCondition = New LogicalTokenCollection(Tokens, whileIndex + 1, LastLogicalToken.LogicalLineIndex)
             Return True
         End If
 
         ''until
-        Dim untilIndex As Integer = Me.Index(GetType(UntilToken), 0)
+        Dim untilIndex As Integer = Me.IndexOfFirstTokenType(GetType(UntilToken), 0)
         If untilIndex <> -1 Then
             UntilCondition = New LogicalTokenCollection(Tokens, untilIndex + 1, LastLogicalToken.LogicalLineIndex)
             Return True

@@ -142,7 +142,7 @@ Public MustInherit Class NamedAggregrateLogicalLine
             Me.Name = CreateNameToken(elementIdentifier)
 
             Me.Arguments = Nothing
-            leftParenIndex = Me.TypeIndex(GetType(LeftParenToken), 0)
+            leftParenIndex = Me.IndexOfFirstTokenType(GetType(LeftParenToken), 0)
             If leftParenIndex <> -1 Then  'It has arguments
                 argsIndex = CType(Me.Tokens.Contents(leftParenIndex), LeftParenToken).MatchingRightParenToken.LogicalLineIndex
                 ' An unmatched paren fails the parse.
@@ -213,7 +213,7 @@ Public Overridable ReadOnly Property TakesArguments() As Boolean
             ' Matching ignores case and uses the fully qualified name.
             If Me.Name.FullyQualifiedName.ToUpper = Project.StartupObject.ToUpper Then
                 'Won't set as the start up object if it is called "Main"
-                If Not Me.Identifiers("MAIN") Then
+                If Not Me.Identifiers.Contains("MAIN") Then
                     Return True
                 End If
             End If

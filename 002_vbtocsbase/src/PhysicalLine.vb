@@ -696,7 +696,7 @@ Public Class PhysicalLine
         ' Empty pending text is skipped, so runs of spaces or adjacent delimiters create no
         ' tokens.
         If token.Length = 0 Or IsNothing(logicalLine) Then Exit Sub
-        undefined = New UndefinedToken(logicalLine.Tokens, logicalLine.Tokens.ContentsCount, token)
+        undefined = New UndefinedToken(CType(logicalLine.Tokens, LogicalLineTokenCollection), logicalLine.Tokens.ContentsCount, token)
         t = undefined.ClassifyToken
         ' Text that ClassifyToken cannot turn into a token is dropped.
         If IsNothing(t) Then Exit Sub
@@ -709,49 +709,49 @@ Public Class PhysicalLine
     ''' </summary>
     Private Sub AddStringToken(ByVal token As String, ByVal pos As Integer, ByVal logicalLine As LogicalLine)
         Dim t As StringToken
-        t = New StringToken(logicalLine.Tokens, logicalLine.Tokens.ContentsCount, token)
+        t = New StringToken(CType(logicalLine.Tokens, LogicalLineTokenCollection), logicalLine.Tokens.ContentsCount, token)
         Me.Tokens.Add(t)
         logicalLine.Tokens.Add(t)
     End Sub
 
     Private Sub AddAttributeToken(ByVal token As String, ByVal pos As Integer, ByVal logicalLine As LogicalLine)
         Dim t As AttributeToken
-        t = New AttributeToken(logicalLine.Tokens, logicalLine.Tokens.ContentsCount, token)
+        t = New AttributeToken(CType(logicalLine.Tokens, LogicalLineTokenCollection), logicalLine.Tokens.ContentsCount, token)
         Me.Tokens.Add(t)
         logicalLine.Tokens.Add(t)
     End Sub
 
     Private Sub AddArrayEndToken(ByRef pos As Integer, ByVal logicalLine As LogicalLine)
         Dim t As ArrayEndToken
-        t = New ArrayEndToken(logicalLine.Tokens, logicalLine.Tokens.ContentsCount)
+        t = New ArrayEndToken(CType(logicalLine.Tokens, LogicalLineTokenCollection), logicalLine.Tokens.ContentsCount)
         Me.Tokens.Add(t)
         logicalLine.Tokens.Add(t)
     End Sub
 
     Private Sub AddArrayStartToken(ByRef pos As Integer, ByVal logicalLine As LogicalLine)
         Dim t As ArrayStartToken
-        t = New ArrayStartToken(logicalLine.Tokens, logicalLine.Tokens.ContentsCount)
+        t = New ArrayStartToken(CType(logicalLine.Tokens, LogicalLineTokenCollection), logicalLine.Tokens.ContentsCount)
         Me.Tokens.Add(t)
         logicalLine.Tokens.Add(t)
     End Sub
 
     Private Sub AddAttributeEndToken(ByRef pos As Integer, ByVal logicalLine As LogicalLine)
         Dim t As AttributeEndToken
-        t = New AttributeEndToken(logicalLine.Tokens, logicalLine.Tokens.ContentsCount)
+        t = New AttributeEndToken(CType(logicalLine.Tokens, LogicalLineTokenCollection), logicalLine.Tokens.ContentsCount)
         Me.Tokens.Add(t)
         logicalLine.Tokens.Add(t)
     End Sub
 
     Private Sub AddAttributeStartToken(ByRef pos As Integer, ByVal logicalLine As LogicalLine)
         Dim t As AttributeStartToken
-        t = New AttributeStartToken(logicalLine.Tokens, logicalLine.Tokens.ContentsCount)
+        t = New AttributeStartToken(CType(logicalLine.Tokens, LogicalLineTokenCollection), logicalLine.Tokens.ContentsCount)
         Me.Tokens.Add(t)
         logicalLine.Tokens.Add(t)
     End Sub
 
     Private Sub AddConcatenationToken(ByRef pos As Integer, ByVal logicalLine As LogicalLine)
         Dim t As ConcatenationToken
-        t = New ConcatenationToken(logicalLine.Tokens, logicalLine.Tokens.ContentsCount)
+        t = New ConcatenationToken(CType(logicalLine.Tokens, LogicalLineTokenCollection), logicalLine.Tokens.ContentsCount)
         Me.Tokens.Add(t)
         logicalLine.Tokens.Add(t)
     End Sub
@@ -759,7 +759,7 @@ Public Class PhysicalLine
     Private Sub AddDateToken(ByVal token As String, ByVal pos As Integer, ByVal logicalLine As LogicalLine)
         Dim t As DateToken
 
-        t = New DateToken(logicalLine.Tokens, logicalLine.Tokens.ContentsCount, token)
+        t = New DateToken(CType(logicalLine.Tokens, LogicalLineTokenCollection), logicalLine.Tokens.ContentsCount, token)
         Me.Tokens.Add(t)
         logicalLine.Tokens.Add(t)
     End Sub
@@ -769,56 +769,56 @@ Public Class PhysicalLine
     ''' </summary>
     Private Sub AddBlankToken(ByRef pos As Integer, ByVal logicalLine As LogicalLine)
         Dim t As BlankToken
-        t = New BlankToken(logicalLine.Tokens, logicalLine.Tokens.ContentsCount)
+        t = New BlankToken(CType(logicalLine.Tokens, LogicalLineTokenCollection), logicalLine.Tokens.ContentsCount)
         Me.Tokens.Add(t)
         logicalLine.Tokens.Add(t)
     End Sub
 
     Private Sub AddCommaToken(ByRef pos As Integer, ByVal logicalLine As LogicalLine)
         Dim t As CommaToken
-        t = New CommaToken(logicalLine.Tokens, logicalLine.Tokens.ContentsCount)
+        t = New CommaToken(CType(logicalLine.Tokens, LogicalLineTokenCollection), logicalLine.Tokens.ContentsCount)
         Me.Tokens.Add(t)
         logicalLine.Tokens.Add(t)
     End Sub
 
     Private Sub AddCommentToken(ByVal token As String, ByVal pos As Integer, ByVal logicalLine As LogicalLine)
         Dim t As CommentToken
-        t = New CommentToken(logicalLine.Tokens, logicalLine.Tokens.ContentsCount, token)
+        t = New CommentToken(CType(logicalLine.Tokens, LogicalLineTokenCollection), logicalLine.Tokens.ContentsCount, token)
         Me.Tokens.Add(t)
         logicalLine.Tokens.Add(t)
     End Sub
 
     Private Sub AddColonEqualsToken(ByRef pos As Integer, ByVal logicalLine As LogicalLine)
         Dim t As ColonEqualsToken
-        t = New ColonEqualsToken(logicalLine.Tokens, logicalLine.Tokens.ContentsCount)
+        t = New ColonEqualsToken(CType(logicalLine.Tokens, LogicalLineTokenCollection), logicalLine.Tokens.ContentsCount)
         Me.Tokens.Add(t)
         logicalLine.Tokens.Add(t)
     End Sub
 
     Private Sub AddLeftParenToken(ByRef pos As Integer, ByVal logicalLine As LogicalLine)
         Dim t As LeftParenToken
-        t = New LeftParenToken(logicalLine.Tokens, logicalLine.Tokens.ContentsCount)
+        t = New LeftParenToken(CType(logicalLine.Tokens, LogicalLineTokenCollection), logicalLine.Tokens.ContentsCount)
         Me.Tokens.Add(t)
         logicalLine.Tokens.Add(t)
     End Sub
 
     Private Sub AddRightParenToken(ByRef pos As Integer, ByVal logicalLine As LogicalLine)
         Dim t As RightParenToken
-        t = New RightParenToken(logicalLine.Tokens, logicalLine.Tokens.ContentsCount)
+        t = New RightParenToken(CType(logicalLine.Tokens, LogicalLineTokenCollection), logicalLine.Tokens.ContentsCount)
         Me.Tokens.Add(t)
         logicalLine.Tokens.Add(t)
     End Sub
 
     Private Sub AddLineContinuationToken(ByRef pos As Integer, ByVal logicalLine As LogicalLine)
         Dim t As LineContinuationToken
-        t = New LineContinuationToken(logicalLine.Tokens, logicalLine.Tokens.ContentsCount)
+        t = New LineContinuationToken(CType(logicalLine.Tokens, LogicalLineTokenCollection), logicalLine.Tokens.ContentsCount)
         Me.Tokens.Add(t)
         logicalLine.Tokens.Add(t)
     End Sub
 
     Private Sub AddLineSplitToken(ByRef pos As Integer, ByVal logicalLine As LogicalLine)
         Dim t As LineSplitToken
-        t = New LineSplitToken(logicalLine.Tokens, logicalLine.Tokens.ContentsCount)
+        t = New LineSplitToken(CType(logicalLine.Tokens, LogicalLineTokenCollection), logicalLine.Tokens.ContentsCount)
         Me.Tokens.Add(t)
         logicalLine.Tokens.Add(t)
     End Sub

@@ -43,22 +43,22 @@ Public Class TokenClassifier
                 Dim dateToken As New DateToken
                 Dim floatingPointToken As New FloatingPointToken
 
-                If decimalToken.TokensMatch(m.Value) Then _
+                If decimalToken.Match(m.Value) Then _
                     Return New DecimalToken(m.LogicalLineTokenCollection, _
                     m.LogicalLineIndex, m.Value)
-                If integerToken.TokensMatch(m.Value) Then _
+                If integerToken.Match(m.Value) Then _
                     Return New IntegerToken(m.LogicalLineTokenCollection, _
                     m.LogicalLineIndex, m.Value)
-                If hexToken.TokensMatch(m.Value) Then _
+                If hexToken.Match(m.Value) Then _
                     Return New HexToken(m.LogicalLineTokenCollection, _
                     m.LogicalLineIndex, m.Value)
-                If octalToken.TokensMatch(m.Value) Then _
+                If octalToken.Match(m.Value) Then _
                     Return New OctalToken(m.LogicalLineTokenCollection, _
                     m.LogicalLineIndex, m.Value)
-                If dateToken.TokensMatch(m.Value) Then _
+                If dateToken.Match(m.Value) Then _
                     Return New DateToken(m.LogicalLineTokenCollection, _
                     m.LogicalLineIndex, m.Value)
-                If floatingPointToken.TokensMatch(m.Value) Then _
+                If floatingPointToken.Match(m.Value) Then _
                     Return New FloatingPointToken(m.LogicalLineTokenCollection, _
                     m.LogicalLineIndex, m.Value)
 

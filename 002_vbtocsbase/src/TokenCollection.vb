@@ -239,7 +239,7 @@ Public Class TokenCollection
     ''' subclasses, within the logical range. A startIndex of -1, or any index before the first
     ''' logical token, starts the search at the first logical token.
     ''' </summary>
-    Default Public ReadOnly Property IndexOfFirstTokenType(ByVal tokenType As System.Type, _
+    Public ReadOnly Property IndexOfFirstTokenType(ByVal tokenType As System.Type, _
     Optional ByVal startIndex As Integer = -1) As Integer
         Get
             Dim tokenIndex As Integer
@@ -343,7 +343,7 @@ Public Class TokenCollection
             For tokenIndex = 0 To ContentsCount - 1
                 token = DirectCast(Contents(tokenIndex), Token)
 
-                If cTypeStatement.TokensMatch(Me, tokenIndex) Then
+                If cTypeStatement.Match(Me, tokenIndex) Then
                     sb.Append(cTypeStatement.ToCSharp)
                     ' The For loop adds 1 after this, so EndingPos must be the last index the
                     ' CType pattern consumed.

@@ -1290,7 +1290,7 @@ Public MustInherit Class VBConverterObject
     ''' <summary>
     ''' Objects that do not override this add nothing to the generated C#.
     ''' </summary>
-    Public Overridable ReadOnly Property ToCSharp() As String
+    Public Overridable ReadOnly Property ToCSharp() As String Implements IVBConverterObject.ToCSharp
         Get
             Return ""
         End Get

@@ -7,7 +7,7 @@ Imports System.Text
 ''' </summary>
 Public Class VBConverterObjectCollection
 	Inherits VBConverterObject
-	Default Public ReadOnly Property Index(ByVal i As Integer) As Object
+	Default Public ReadOnly Property Item(ByVal i As Integer) As Object
 		Get
 			Return Contents(i)
 		End Get

@@ -324,13 +324,13 @@ Public Class VBFile
     Public ReadOnly Property AllLogicalTokensOfType(ByVal type As System.Type) As TokenCollection
         Get
             Dim logicalLine As LogicalLine
-            ' The loop variable is IdentifierToken, so every token returned by Item(type) must be
+            ' The loop variable is IdentifierToken, so every token returned by AllTokensOfType(type) must be
             ' one.
             Dim token As IdentifierToken
             Dim results As New TokenCollection
 
             For Each logicalLine In Me.LogicalLines.Contents
-                Dim tokens As TokenCollection = logicalLine.Item(type)
+                Dim tokens As TokenCollection = logicalLine.AllTokensOfType(type)
                 For Each token In tokens.Contents
                     results.Add(token)
                 Next

@@ -691,7 +691,7 @@ Public Class VBProjectFile
                     ' For a MyBase event there is no field assignment to attach to. The handler is
                     ' instead attached after the first assignment inside InitializeComponent of
                     ' the same class. If that routine has no assignment, no handler is added.
-                    If CType(handlesClauseToken.Terms.Item(0), Term).Name.ToUpper = "MYBASE" Then
+                    If CType(handlesClauseToken.Terms.Item(0), Term).Term.ToUpper = "MYBASE" Then
                         Dim containingLogicalLine As LogicalLine = CType(handlesClauseToken.Terms.Item(0), Term).Token.LogicalLine
                         Dim containingClassLine As ClassLine = containingLogicalLine.ContainingClassLine
                         Dim handlerAdded As Boolean = False

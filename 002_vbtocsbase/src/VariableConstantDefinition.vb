@@ -93,7 +93,7 @@ Public MustInherit Class VariableConstantDefinition
 
             ' The As search starts at startIndex and can find an As that belongs to a later
             ' definition. That is why a hit past endIndex counts as none.
-            asIndex = line.IndexOf(GetType(AsToken), startIndex)
+            asIndex = line.IndexOfFirstTokenType(GetType(AsToken), startIndex)
             If asIndex = -1 Or asIndex > endIndex Then
                 ' if there is no As keyword, then the type must be inferred from the
                 ' assignment
@@ -166,7 +166,7 @@ Public MustInherit Class VariableConstantDefinition
 
         ' The search starts at startIndex, so an "=" at or past endIndex belongs to this range
         ' only if nothing follows it. In that case it is treated as no initializer.
-        equalsIndex = line.IndexOf(GetType(EqualsToken), startIndex)
+        equalsIndex = line.IndexOfFirstTokenType(GetType(EqualsToken), startIndex)
         If equalsIndex = -1 Or equalsIndex >= endIndex Then
             If Me.ValueRequired Then line.ParseError = True
         Else

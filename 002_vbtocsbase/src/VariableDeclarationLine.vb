@@ -243,7 +243,7 @@ Public Class VariableDefinition
             Name.Value = newName
             ' Each reference's b is set too, so every use matches the new name.
             For Each t As Term In Name.References.Contents
-                t.b = newName
+                t.Term = newName
             Next
         End If
     End Sub
