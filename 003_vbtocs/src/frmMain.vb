@@ -651,7 +651,7 @@ Public Class frmMain
             ' What obj1 holds depends on the event type. A cast that doesn't match is caught
             ' below.
             Select Case eventtype
-                Case ConversionEventType.ClassifyingLineError
+                Case ConversionEventType.CannotClassifyLine
                     Call ClassifyLineError(CType(obj1, LogicalLine))
 
                 Case ConversionEventType.ConversionDone
@@ -660,10 +660,10 @@ Public Class frmMain
 
                     StatusMessage("Conversion Done")
 
-                Case ConversionEventType.ConvertToCSharpError
+                Case ConversionEventType.ErrorConvertingToCSharp
                     Call ToCSharpError(CType(obj1, LogicalLine))
 
-                Case ConversionEventType.InternalError
+                Case ConversionEventType.Exception
                     StatusMessage("Internal Error")
 
 
@@ -673,7 +673,7 @@ Public Class frmMain
                 Case ConversionEventType.ParseError
                     Call ParseError(CType(obj1, LogicalLine))
 
-                Case ConversionEventType.ProjectPctDone
+                Case ConversionEventType.PctDone
 
                     ' For this event obj1 carries the completed fraction as a number between 0 and
                     ' 1.
