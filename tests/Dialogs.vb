@@ -60,6 +60,36 @@ Public Module Dialogs
     End Function
 
     ''' <summary>
+    ''' Clicks a link label as the mouse would.
+    ''' </summary>
+    Public Sub ClickLink(ByVal link As Control)
+        GetType(LinkLabel).GetMethod("OnLinkClicked", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(link, {New LinkLabelLinkClickedEventArgs(CType(link, LinkLabel).Links(0))})
+    End Sub
+
+    ''' <summary>
+    ''' A fresh copy of a project under tests/data, in a folder of its own; returns its .vbproj.
+    ''' </summary>
+    Public Function CopyOfProject(ByVal name As String) As String
+        Dim target As String = Path.Combine(Path.GetTempPath(), "vbtocs-tests", Guid.NewGuid.ToString("N"), name)
+        Directory.CreateDirectory(target)
+        For Each f As String In Directory.GetFiles(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "data", name))
+            File.Copy(f, Path.Combine(target, Path.GetFileName(f)))
+        Next
+        Return Path.Combine(target, name & ".vbproj")
+    End Function
+
+    ''' <summary>
+    ''' The main window as Main starts it, after the licence agreement was accepted.
+    ''' </summary>
+    Public Function ShownMainWindow() As vbtocs.frmMain
+        Environment.CurrentDirectory = AppDomain.CurrentDomain.BaseDirectory
+        If Not File.Exists(LicenseFileName()) Then File.WriteAllText(LicenseFileName(), vbCrLf)
+        Dim main As New vbtocs.frmMain()
+        Answering(Sub() main.Show())
+        Return main
+    End Function
+
+    ''' <summary>
     ''' Pumps messages until done answers True or the seconds run out.
     ''' </summary>
     Public Function WaitFor(ByVal done As Func(Of Boolean), Optional ByVal seconds As Integer = 10) As Boolean

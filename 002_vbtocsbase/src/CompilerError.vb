@@ -168,16 +168,16 @@ Public MustInherit Class CompilerError
        End Function
 
        ''' <summary>
-       ''' Maps the error's file name to the project's key. Text up to the first backslash is
+       ''' Maps the error's file name to the project's key. The compiler names the file as it was
+       ''' given, the target directory and then the relative path; the target directory is
        ''' dropped, the name is upper-cased and its last three characters become ".VB". For
-       ''' example, "out\Form1.cs" becomes "FORM1.VB". An empty name or an unknown key returns
-       ''' Nothing.
+       ''' example, "C:\p\CS\Form1.cs" becomes "FORM1.VB". An empty name or an unknown key
+       ''' returns Nothing.
        ''' </summary>
        Public Function VBFile() As VBFile
            Dim fileName As String = Me.g.FileName
            If fileName = "" Then Return Nothing
-           Dim i As Integer = InStr(fileName, "\")
-           If i <> 0 Then fileName = Right(fileName, fileName.Length - i)
+           If fileName.StartsWith(Project.TargetDirectory) Then fileName = Mid(fileName, Project.TargetDirectory.Length + 1)
            fileName = Left(fileName.ToUpper(), fileName.Length - 3) & ".VB"
            If Not Project.VbFiles.ContainsKey(fileName) Then Return Nothing
            Return CType(Project.VbFiles.Item(fileName), VBFile)

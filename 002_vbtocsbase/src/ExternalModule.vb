@@ -16,13 +16,14 @@ Public Class ExternalModule
         Return True
     End Function
     ''' <summary>
-    ''' A Module compiles to a sealed class with no public constructors. It is not nested and
-    ''' derives directly from Object.
+    ''' A Module compiles to a sealed class with no public constructors, marked as a standard
+    ''' module. It is not nested and derives directly from Object.
     ''' </summary>
     Public Shared ReadOnly Property IsModule(ByVal t As System.Type) As Boolean
         Get
             Try
                 If Not t.IsSealed Or Not t.IsClass Then Return False
+                If Not t.IsDefined(GetType(CompilerServices.StandardModuleAttribute), False) Then Return False
                 If t.GetConstructors.Length > 0 Then Return False
                 ' Reflection names nested types Outer+Inner.
                 If InStr(t.FullName, "+") > 0 Then Return False

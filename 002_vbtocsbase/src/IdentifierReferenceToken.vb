@@ -364,7 +364,7 @@ Public Class IdentifierReferenceToken
             ' Later terms resolve relative to earlier ones, so nothing more can be done here.
             If Not FirstTerm.IsResolved Then Exit Sub
 
-            Dim identifier As String = Terms.Contents(0).Value
+            Dim identifier As String = Terms.Contents(0).Term
 
             For i As Integer = 1 To Terms.ContentsCount - 1
 

@@ -862,7 +862,7 @@ Public Class VBProjectFile
             ' This assumes the name ends in ".vbproj", which is 7 characters. For example,
             ' "C:\p\App.vbproj" gives "App.csproj".
             Dim nakedFileName As String = Left(Me.FileName, Me.FileName.Length - 7) & ".csproj"
-            Dim dirElements() As String = Split(nakedFileName, "\")
+            Dim dirElements() As String = nakedFileName.Split("\"c, "/"c)
             Return dirElements(UBound(dirElements))
         End Get
     End Property
@@ -1052,7 +1052,7 @@ Public Class VBProjectFile
     Private Function IsWithinDirectory(ByVal baseDirectory As String, ByVal relativePath As String) As Boolean
         Try
             Dim basePath As String = System.IO.Path.GetFullPath(baseDirectory & "\")
-            If Not basePath.EndsWith("\") Then basePath = basePath & "\"
+            If Not basePath.EndsWith(System.IO.Path.DirectorySeparatorChar) Then basePath = basePath & System.IO.Path.DirectorySeparatorChar
             Dim fullPath As String = System.IO.Path.GetFullPath(baseDirectory & "\" & relativePath)
             ' A path equal to the base directory itself is not a file inside it, so it is
             ' rejected. The compare ignores case, as Windows paths do.

@@ -1,0 +1,5 @@
+Module M
+    Sub S()
+        End Frobnicate
+    End Sub
+End Module
