@@ -23,7 +23,9 @@ Public Module Dialogs
                                        Dim text As FieldInfo = f.GetType.GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
                                        If IsNothing(text) Then
                                            seen.Add(f.Text)
-                                           If Not IsNothing(answer) Then answer(f)
+                                           ' Answered from the message loop, so that the message boxes the answer
+                                           ' opens are answered in turn.
+                                           If Not IsNothing(answer) Then f.BeginInvoke(answer, f)
                                        Else
                                            seen.Add(f.Text & ": " & CStr(text.GetValue(f)))
                                            Dim buttons As List(Of Button) = f.Controls.OfType(Of Button).ToList()

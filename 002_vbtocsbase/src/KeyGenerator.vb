@@ -53,8 +53,8 @@ Public Class KeyGenerator
         Dim total As Long = 0
 
         ' Dashes and spaces are removed, so both grouped and plain forms check the same.
-        part = Replace(key, "-", "")
-        part = Replace(part, " ", "")
+        part = key.Replace("-", "")
+        part = part.Replace(" ", "")
 
         Dim i As Integer
         For i = 0 To part.Length - 1

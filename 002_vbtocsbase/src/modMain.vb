@@ -81,6 +81,7 @@ Public Module ModMain
                 Dim theKey As String
                 Dim sr As New StreamReader(RegistrationFileName())
                 theKey = sr.ReadToEnd()
+                sr.Close()
                 Dim kg As New KeyGenerator
                 If kg.CheckKey(theKey) Then
                     IsTrialVersion = False
