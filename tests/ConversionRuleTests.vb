@@ -44,13 +44,26 @@ Public Class ConversionRuleTests
         Dim watcher As String() = CSharpLines(project, "Watcher.cs")
         Assert.Contains("private Shape m_Shape;", watcher)
         Assert.Contains("private void m_Shape_SidesChanged (object sender, EventArgs e)", watcher)
+        Assert.Equal(IO.File.ReadAllText(Path.Combine(Path.GetDirectoryName(project), "readme.txt")), IO.File.ReadAllText(Path.Combine(Path.GetDirectoryName(project), "CS", "readme.txt")))
+        Assert.Equal("ConversionDone: Conversion Done", events.Last())
+    End Sub
+
+    <Fact>
+    Public Sub CompilerErrorsAreFixedFromTheMessagesAsMcsQuotesThem()
+        Dim project As String = CopyOfProject("Sample")
+        IO.File.WriteAllText(project, IO.File.ReadAllText(project).Replace("RelPath = ""readme.txt""", "RelPath = ""Calc.vb"" />" & vbCrLf & "<File RelPath = ""readme.txt"""))
+        IO.File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "data", "Calc.vb"), Path.Combine(Path.GetDirectoryName(project), "Calc.vb"))
+        Converted(project)
+
         ' The Handles clause is attached where the field is assigned. Its plain EventHandler
         ' doesn't fit the event's own delegate, and the CS0029 fixer casts it to the type it reads
         ' from the compiler's message.
         Assert.Contains("Cannot implicitly convert type `System.EventHandler' to `Sample.Shape.SidesChangedHandler'", String.Join(vbLf, events))
-        Assert.Contains(watcher, Function(l) l.StartsWith("this.m_Shape.SidesChanged += (") AndAlso l.EndsWith("Sample.Shape.SidesChangedHandler) new EventHandler(this.m_Shape_SidesChanged);"))
-        Assert.Equal(IO.File.ReadAllText(Path.Combine(Path.GetDirectoryName(project), "readme.txt")), IO.File.ReadAllText(Path.Combine(Path.GetDirectoryName(project), "CS", "readme.txt")))
-        Assert.Equal("ConversionDone: Conversion Done", events.Last())
+        Assert.Contains("this.m_Shape.SidesChanged += (Sample.Shape.SidesChangedHandler) new EventHandler(this.m_Shape_SidesChanged);", CSharpLines(project, "Watcher.cs"))
+        Dim calc As String() = CSharpLines(project, "Calc.cs")
+        Assert.Contains("int n = System.Convert.ToInt32(s);", calc)
+        Assert.Contains("string s = System.Convert.ToString(n);", calc)
+        Assert.DoesNotContain(Directory.GetFiles(Path.Combine(Path.GetDirectoryName(project), "CS")), Function(f) IO.File.ReadAllText(f).Contains("`"))
     End Sub
 
     <Fact>

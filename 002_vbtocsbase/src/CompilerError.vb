@@ -295,9 +295,9 @@ Public MustInherit Class CompilerError
        ''' <summary>
        ''' Returns the error text.
        ''' </summary>
-       ''' <returns>Returns the error text.</returns>
+       ''' <returns>Returns the error text, with mcs's opening quote (`x') read as csc's ('x').</returns>
        Public Function ErrorText() As String
-           Return g.ErrorText
+           Return Replace(g.ErrorText, "`", "'")
        End Function
 
        ''' <summary>

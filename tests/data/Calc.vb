@@ -1,0 +1,13 @@
+Module Calc
+
+    Function Parse(ByVal s As String) As Integer
+        Dim n As Integer = s
+        Return n
+    End Function
+
+    Function Label(ByVal n As Integer) As String
+        Dim s As String = n
+        Return s
+    End Function
+
+End Module
