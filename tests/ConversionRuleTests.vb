@@ -23,6 +23,26 @@ Public Class ConversionRuleTests
         Return IO.File.ReadAllLines(Path.Combine(Path.GetDirectoryName(project), "CS", file)).Select(Function(l) l.Trim()).ToArray()
     End Function
 
+    ''' <summary>
+    ''' A copy of the sample project with a file of tests/data added to it; returns its .vbproj.
+    ''' </summary>
+    Private Shared Function SampleWith(ByVal file As String) As String
+        Dim project As String = CopyOfProject("Sample")
+        IO.File.WriteAllText(project, IO.File.ReadAllText(project).Replace("RelPath = ""readme.txt""", "RelPath = """ & file & """ />" & vbCrLf & "<File RelPath = ""readme.txt"""))
+        IO.File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "data", file), Path.Combine(Path.GetDirectoryName(project), file))
+        Return project
+    End Function
+
+    ''' <summary>
+    ''' The C# of a file of tests/data converted in the sample project, its non-blank lines joined
+    ''' by "|", so that a run of lines can be looked for.
+    ''' </summary>
+    Private Function ConvertedFile(ByVal file As String) As String
+        Dim project As String = SampleWith(file)
+        Converted(project)
+        Return "|" & String.Join("|", CSharpLines(project, Path.ChangeExtension(file, ".cs")).Where(Function(l) l <> "")) & "|"
+    End Function
+
     <Fact>
     Public Sub EachConstructOfTheSampleIsWrittenInCSharp()
         Dim project As String = CopyOfProject("Sample")
@@ -50,9 +70,7 @@ Public Class ConversionRuleTests
 
     <Fact>
     Public Sub CompilerErrorsAreFixedFromTheMessagesAsMcsQuotesThem()
-        Dim project As String = CopyOfProject("Sample")
-        IO.File.WriteAllText(project, IO.File.ReadAllText(project).Replace("RelPath = ""readme.txt""", "RelPath = ""Calc.vb"" />" & vbCrLf & "<File RelPath = ""readme.txt"""))
-        IO.File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "data", "Calc.vb"), Path.Combine(Path.GetDirectoryName(project), "Calc.vb"))
+        Dim project As String = SampleWith("Calc.vb")
         Converted(project)
 
         ' The Handles clause is attached where the field is assigned. Its plain EventHandler
@@ -63,7 +81,68 @@ Public Class ConversionRuleTests
         Dim calc As String() = CSharpLines(project, "Calc.cs")
         Assert.Contains("int n = System.Convert.ToInt32(s);", calc)
         Assert.Contains("string s = System.Convert.ToString(n);", calc)
+        ' And between two objects becomes &, which C# allows once both are cast to int.
+        Assert.Contains("return (int) a & (int)  b;", calc)
         Assert.DoesNotContain(Directory.GetFiles(Path.Combine(Path.GetDirectoryName(project), "CS")), Function(f) IO.File.ReadAllText(f).Contains("`"))
+    End Sub
+
+    <Fact>
+    Public Sub SelectCasesLoopsIfsAndCatchesKeepTheirBlocks()
+        Dim cs As String = ConvertedFile("Blocks.vb")
+
+        ' The copy of the last Case's body ends at End Select.
+        Assert.Contains("|case 2:|n = n + 1;|break;|case 3:|n = n + 1;|break;|}|return n * 9;|", cs)
+        ' A Case on a variable becomes an if on the Select's own expression, in a default section
+        ' that ends with a break, also where its body is empty.
+        Assert.Contains("|switch (limit)|{|case 2:|return 3;|}|break;|default:|if (n == limit)|{|return 4;|}|break;|}|return 5;|", cs)
+        Assert.Contains("|default:|if (n == limit)|{|break;|}|break;|}|return 2;|", cs)
+        ' Exit Do leaves the Do that holds it, not the one after it.
+        Assert.Contains("|} while (n > 0);|endOfDoLoop:|return j;|", cs)
+        Assert.Contains("|for (i = n; i >= 1; i += -2)|", cs)
+        ' Next j, i closes both loops.
+        Assert.Contains("|t = t + i * j;|}|}|return t;|", cs)
+        Assert.Contains("|foreach (object thing in items)|", cs)
+        ' A single-line If with Else runs one of its branches, and nothing before it.
+        Assert.Contains("|n = n + 1;|}|if (n > 2)|n = n + 1;|else|n = n - 1;|return n;|", cs)
+        Assert.Contains("|catch (Exception)|{|return 0;|", cs)
+        Assert.Contains("|catch (DivideByZeroException) when (n == 0)|", cs)
+    End Sub
+
+    <Fact>
+    Public Sub LiteralsAndOperatorsKeepTheirValues()
+        Dim cs As String = ConvertedFile("Literals.vb")
+
+        For Each expected As String In {"long big = System.Convert.ToInt64(""5000000000"");", "int hex = -0xF;", "int oct = 15;", "float small = 2.5F;",
+                                        "double tiny = 1.5E-3;", "int lorem = 3;", "DateTime stamp = DateTime.MinValue;",
+                                        "DateTime day = DateTime.Parse(""1/2/2003"", System.Globalization.CultureInfo.InvariantCulture);",
+                                        "bool missing = x == null;", "string text = ""a"" + ""b"" + ""\r\n"";", "if (x == ""a=b"")"}
+            Assert.Contains("|" & expected & "|", cs)
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub DeclarationsKeepTheirTypesInterfacesAndNamespaces()
+        Dim cs As String = ConvertedFile("Declarations.vb")
+
+        For Each expected As String In {"#if LEVEL && DEBUG", "public class Square : IShape, INamed", "public delegate void Notify(int code);",
+                                        "public static extern object Beep();", "public static extern object Tick(int unused);",
+                                        "public void SetLabel(int i, string value)", "Helpers.@error = i;", "return Helpers.Twice(2);",
+                                        "StringType.MidStmtStr(ref s, 1, 1, ""x"");", "public object Guess(int n)"}
+            Assert.Contains("|" & expected & "|", cs)
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub EndInterfaceClosesItsInterfaceAndTheNamespaceGoesOn()
+        Dim p As New VBProjectFile()
+        p.RootNamespace = "Sample"
+        Dim file As New VBFile(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "data", "Declarations.vb"))
+        file.ProjectFile = p
+        file.Parse()
+
+        Dim lines As List(Of LogicalLine) = file.AllLogicalLines.Contents.Cast(Of LogicalLine).ToList()
+        Assert.All(lines.OfType(Of EndInterfaceLine), Sub(l) Assert.IsType(Of InterfaceLine)(l.StartingLine))
+        Assert.Equal("Sample.Outer.Inner", lines.OfType(Of ClassLine).Single().CurrentNamespace)
     End Sub
 
     <Fact>

@@ -20,6 +20,7 @@ Public Class ReportListViewTests
     Public Sub AColumnSortsAsNumbersDatesOrTextByItsFirstValue()
         Assert.Equal({"", "9", "10", "100"}, SortedByHeader(Rows("10", "", "9", "100")))
         Assert.Equal({"12/31/2023", "1/4/2024", "1/5/2024"}, SortedByHeader(Rows("1/5/2024", "12/31/2023", "1/4/2024")))
+        Assert.Equal({"", "1/4/2024", "1/5/2024"}, SortedByHeader(Rows("1/5/2024", "", "1/4/2024")))
         Assert.Equal({"apple", "Banana", "cherry"}, SortedByHeader(Rows("cherry", "apple", "Banana")))
     End Sub
 
@@ -53,6 +54,7 @@ Public Class ReportListViewTests
         list.LoadFirstColumn(New ArrayList({"x", "y"}))
         Assert.Equal("x", list.SelectedItemText())
         Assert.Equal(2, list.Items.Count)
+        Assert.Null(list.ItemTagged("x"))
 
         Dim other As New ListView()
         other.Columns.Add("Name", 120) : other.Columns.Add("Lines", 45)

@@ -43,7 +43,7 @@ Public Class ReportListView
 
         For Each i In Items
             ' Matching ignores case and surrounding spaces. The first match wins.
-            If Trim(CStr(i.Tag).ToUpper) = Trim(tag.ToUpper) Then
+            If Trim(CStr(i.Tag)).ToUpper = Trim(tag.ToUpper) Then
                 Return i
             End If
         Next i
@@ -174,6 +174,10 @@ Public Class ReportListView
                         If szItem.CompareTo(szPivot) > 0 Then Exit While
 
                     Case DATE_SORT
+                        ' Blank or non-date text counts as the earliest date, as the numeric sort
+                        ' counts it as 0.
+                        If Not IsDate(szItem) Then szItem = CStr(Date.MinValue)
+                        If Not IsDate(szPivot) Then szPivot = CStr(Date.MinValue)
                         If CDate(szItem).CompareTo(CDate(szPivot)) > 0 Then Exit While
 
                     Case NUM_SORT
@@ -199,6 +203,8 @@ Public Class ReportListView
                         If szItem.CompareTo(szPivot) <= 0 Then Exit While
 
                     Case DATE_SORT
+                        If Not IsDate(szItem) Then szItem = CStr(Date.MinValue)
+                        If Not IsDate(szPivot) Then szPivot = CStr(Date.MinValue)
                         If CDate(szItem).CompareTo(CDate(szPivot)) <= 0 Then Exit While
 
                     Case NUM_SORT

@@ -65,13 +65,13 @@ Public MustInherit Class AggregateLogicalLine
   End Property
 
   ''' <summary>
-  ''' Gathers matching tokens from this line and, through each child's indexer, from every nested
-  ''' line.
+  ''' Gathers matching tokens from this line and, through each child's AllTokensOfType, from every
+  ''' nested line.
   ''' </summary>
   Overrides ReadOnly Property AllTokensOfType(ByVal type As Type) As TokenCollection
     Get
       Dim ll As LogicalLine
-      Dim t As IdentifierToken
+      Dim t As Token
       Dim tc As TokenCollection
 
       tc = MyBase.AllTokensOfType(type)

@@ -40,7 +40,7 @@ Public Class ArgumentDefinition
   Public Sub New(ByVal pi As ParameterInfo)
     MyBase.New(pi)
     Me.IsOptional = pi.IsOptional
-    Me.IsByVal = pi.IsIn
+    Me.IsByVal = Not pi.ParameterType.IsByRef
   End Sub
 
   Protected Overrides Function CreateNameToken(ByVal t As Token) As VariableConstantNameToken
@@ -109,8 +109,7 @@ Public Class ArgumentDefinition
       If Not IsNothing(Me.Type) Then
         ' Brackets are removed from the type so that the array rank comes only from
         ' ArrayDefinition.
-        sb.Append(Replace(Me.Type.ToCSharp, "[", ""))
-        sb.Replace("]", "")
+        sb.Append(Replace(Replace(Me.Type.ToCSharp, "[", ""), "]", ""))
       End If
       If Not IsNothing(Me.ArrayDefinition) Then
         sb.Append(Me.ArrayDefinition.ToCSharp)

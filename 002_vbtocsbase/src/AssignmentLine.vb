@@ -119,9 +119,9 @@ Public Class AssignmentLine
 
     Function IsMidAssignment() As Boolean
 
-        ' Only "MID" with the "=" operator and more than one left-side token counts as a Mid
-        ' assignment.
-        If Me.LeftSideTokens.FirstLogicalToken.Value.ToUpper = "MID" And Me.AssignmentToken.IsEqualsToken And Me.LeftSideTokens.LogicalTokenCount > 1 Then
+        ' Only "MID" or "MID$" with the "=" operator and more than one left-side token counts as a
+        ' Mid assignment.
+        If Replace(Me.LeftSideTokens.FirstLogicalToken.Value.ToUpper, "$", "") = "MID" And Me.AssignmentToken.IsEqualsToken And Me.LeftSideTokens.LogicalTokenCount > 1 Then
             Return True
         End If
         Return False

@@ -25,7 +25,7 @@ Public Class CLngToken
     ''' </summary>
     Public Overrides ReadOnly Property ToCSharp() As String
         Get
-            Return "System.Convert.ToInt32"
+            Return "System.Convert.ToInt64"
         End Get
     End Property
 #End Region

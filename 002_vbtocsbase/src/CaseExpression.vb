@@ -30,13 +30,13 @@ Public Class CaseExpression
                 Return "case " & Me.ThirdToken.ToCSharp & ":"
             End If
             s = MyBase.ToCSharp & ":"
-            ' Strips leading "IS " from the joined text, case-insensitively and as many times
-            ' as it appears.
+            ' Strips leading "IS " and "= " from the joined text, case-insensitively and as many
+            ' times as they appear.
             Do
                 If Strings.Left(s, 3).ToUpper = "IS " Then
                     s = Strings.Right(s, s.Length - 3)
                 ElseIf Strings.Left(s, 2).ToUpper = "= " Then
-                    s = Strings.Right(s, s.Length - 3)
+                    s = Strings.Right(s, s.Length - 2)
                 Else
                     Exit Do
                 End If

@@ -84,10 +84,10 @@ Public Class CaseLine
                 selectLevel += 1
             End If
             If l.IsEndSelectLine Then
-                selectLevel -= 1
                 If selectLevel = 0 Then
                     Return b
                 End If
+                selectLevel -= 1
             End If
             If l.IsCaseLine And selectLevel = 0 Then
                 Return b

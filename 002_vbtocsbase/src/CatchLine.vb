@@ -86,11 +86,10 @@ Public Class CatchLine
             End If
         End If
 
-        ' The When filter runs from the When token itself to the last logical token on the
-        ' line.
+        ' The When filter runs from the token after When to the last logical token on the line.
         Dim whenPos As Integer = Me(GetType(WhenToken), 0)
         If whenPos <> -1 Then
-            Me.WhenExpression = New LogicalTokenCollection(Me.Tokens, whenPos, Me.LastLogicalToken.LogicalLineIndex)
+            Me.WhenExpression = New LogicalTokenCollection(Me.Tokens, whenPos + 1, Me.LastLogicalToken.LogicalLineIndex)
         End If
 
         Return True
@@ -113,16 +112,23 @@ Public Class CatchLine
     End Property
     Public Overrides ReadOnly Property ToCSharp() As String
         Get
+            ' A When filter follows the catch clause as a C# exception filter.
+            Dim filter As String = ""
+            If Not IsNothing(Me.WhenExpression) Then filter = " when (" & Me.WhenExpression.ToCSharp & ")"
             ' With no variable name, a plain catch is emitted and the type is not used.
-            If IsNothing(Me.Name) Then Return "catch"
+            If IsNothing(Me.Name) Then Return "catch" & filter
+
+            ' A variable named without As is caught as Exception.
+            Dim typeName As String = "Exception"
+            If Not IsNothing(Me.ExceptionType) Then typeName = Me.ExceptionType.ToCSharp
 
             ' When reference tracking shows the variable is never used, only the type is
             ' emitted, so no unused variable is declared.
             If Not IsNothing(Me.Name.References) AndAlso Me.Name.References.ContentsCount = 0 Then
-                Return "catch (" & Me.ExceptionType.ToCSharp & ")"
+                Return "catch (" & typeName & ")" & filter
             End If
 
-            Return "catch (" & Me.ExceptionType.ToCSharp & " " & Me.Name.ToCSharp & ")"
+            Return "catch (" & typeName & " " & Me.Name.ToCSharp & ")" & filter
 
         End Get
     End Property

@@ -357,7 +357,7 @@ Public MustInherit Class CompilerError
                    Return "System.Convert.ToByte(" & exp & ")"
                Case "CHAR"
                    If IsNumeric(exp) Then
-                       Return "'" & exp & "'"
+                       Return "(char) " & exp
                    ElseIf exp.Length = 3 AndAlso (Left(exp, 1) = Chr(34) And Right(exp, 1) = Chr(34)) Then
                        Return "'" & Mid(exp, 2, 1) & "'"
                    Else

@@ -69,15 +69,15 @@ Public Class CompilerErrorCS0019
     ' Everything after the operand token is kept verbatim: a length of 10, rightStart 4 and a
     ' token length of 3 give the last 4 characters.
     rightRemainder = Right(leftText, leftText.Length - rightStart - tokenText.Length + 1)
-    ' For matching types, arithmetic operators cast both operands to int; operators other than
-    ' these and & fall back to the base fix.
+    ' For matching types, arithmetic operators and & cast both operands to int; other operators
+    ' fall back to the base fix.
     If RightType() = LeftType() Then
       If op = "+" Or op = "*" Or op = "/" Or op = "-" Then
         outFormat = outFormat & "(int) " & rightText & op & " (int) " & tokenText & rightRemainder
         Fixed = True
         Return outFormat
       ElseIf op = "&" Then
-        outFormat = outFormat & "System.Convert.ToString(int) " & rightText & op & " (int) " & tokenText & rightRemainder
+        outFormat = outFormat & "(int) " & rightText & op & " (int) " & tokenText & rightRemainder
         Fixed = True
         Return outFormat
       Else

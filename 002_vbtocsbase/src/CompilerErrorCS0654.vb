@@ -56,7 +56,7 @@ Public Class CompilerErrorCS0654
             builder.Append(Mid(afterColumnLine, idx + 2))
         Else
             builder.Append("()")
-            builder.Append(Right(afterColumnLine, afterColumnLine.Length - method.Length))
+            builder.Append(Mid(afterColumnLine, idx + method.Length))
         End If
 
         Fixed = True

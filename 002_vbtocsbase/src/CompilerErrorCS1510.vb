@@ -22,10 +22,10 @@ Public Class CompilerErrorCS1510
         after = LineAfterColumn()
         before = LineBeforeColumn()
         identifier = IdentifierStartingAt(after)
-        appropriateFix = CType(TargetLine.Fixes.Last, CompilerErrorFix)
+        appropriateFix = LastCompilerErrorFix()
 
         'looking for CS1503 error fix
-        If appropriateFix.CompilerError.g.ErrorNumber = "CS1503" Then
+        If Not IsNothing(appropriateFix) AndAlso appropriateFix.CompilerError.g.ErrorNumber = "CS1503" Then
             Dim ce1503 As CompilerErrorCS1503
             ce1503 = CType(appropriateFix.CompilerError, CompilerErrorCS1503)
 
@@ -42,6 +42,7 @@ Public Class CompilerErrorCS1510
             tl.NextTargetLine = TargetLine
             tl.PreviousTargetLine = TargetLine.PreviousTargetLine
             TargetLine.PreviousTargetLine.NextTargetLine = tl
+            TargetLine.PreviousTargetLine = tl
 
             ' Repacks the file's lines after the insertion.
             VBFile().TargetLines.PackLines()

@@ -50,7 +50,7 @@ Public Class CompilerErrorCS1545
         'ought to look left to see whether it's an external reference
         i = -1
         ' The end value is fixed when the loop starts, so after the loop n is again the bracket's
-        ' position. i only records whether a dot came before it.
+        ' position. i is the 1-based position of the last dot before it, or -1 if there is none.
         For n = 0 To n - 1
             c = after(n)
             If c = "."c Then
@@ -64,7 +64,7 @@ Public Class CompilerErrorCS1545
         End If
 
         'so can do the insertion
-        r = LineBeforeColumn() & Left(after, n - 1) & "." & GetAccessorMethodName() & "("
+        r = LineBeforeColumn() & Left(after, i - 1) & "." & GetAccessorMethodName() & "("
         r = r & Right(after, after.Length - n)
 
         Fixed = True

@@ -74,6 +74,8 @@ Public Class CompilerErrorCS0165
                 Return MyBase.FixLine()
             End If
         Loop
+        ErrorFixingCompilerError("Cannot find variable definition for " & Me.VarName & " in CompilerErrorCS0165.")
+        Return MyBase.FixLine()
     End Function
 
     Private Function VarName() As String
@@ -601,7 +603,6 @@ Public Class CompilerErrorCS0118
 xx:     DNName = DenotesName()
         EXName = ExpectedName()
         If (DNName = "property" Or DNName = "variable" Or DNName = "field") And EXName = "method" Then
-            Fixed = True
             Return FixFoundPropertyWhereMethodWasExpected()
         End If
         If DNName = "property" And EXName = "class" Then Return FixFoundPropertyWhereClassWasExpected()

@@ -65,8 +65,8 @@ Public Class CompilerResults
     Public Function NumberWarnings() As Integer
         Return CompilerErrors.NumberWarnings
     End Function
-    Public Function Signature() As Integer
-        Dim s As Integer = 0
+    Public Function Signature() As Long
+        Dim s As Long = 0
         Dim multiplier As Integer = 1
         For Each e As CompilerError In CompilerErrors.Contents
             s += multiplier * (e.g.Column + 2 * e.g.Line + 3 * ExtractNumber(e.g.ErrorNumber))
@@ -75,8 +75,7 @@ Public Class CompilerResults
         Return s
     End Function
     ''' <summary>
-    ''' Keeps only the digits, so "CS1513" becomes 1513. A string with no digits gives "", and
-    ''' CInt("") throws.
+    ''' Keeps only the digits, so "CS1513" becomes 1513. A string with no digits gives 0.
     ''' </summary>
     Private Function ExtractNumber(s As String) As Integer
         Dim r As String = ""
@@ -85,7 +84,7 @@ Public Class CompilerResults
                 r &= Mid(s, i, 1)
             End If
         Next
-        Return CInt(r)
+        Return CInt(Val(r))
     End Function
 End Class
 

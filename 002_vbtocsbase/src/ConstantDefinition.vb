@@ -41,7 +41,8 @@ Public Class ConstantDefinition
     End Property
 
     ''' <summary>
-    ''' With no As clause, Const MAX = 42 gives "const long MAX = 42;".
+    ''' With no As clause, Const MAX = 42 gives "const long MAX = 42;", and 1.5 gives double and
+    ''' True gives bool.
     ''' </summary>
     Public Overrides ReadOnly Property ToCSharp() As String
         Get
@@ -51,17 +52,19 @@ Public Class ConstantDefinition
             End If
             s.Append("const ")
             If Not IsNothing(Type) Then
-                ' Brackets are stripped from the type text. The Replace on the builder removes
-                ' every ] appended so far, including any from the attribute text.
-                s.Append(Replace(Type.ToCSharp, "[", ""))
-                s.Replace("]", "")
+                ' Brackets are stripped from the type text.
+                s.Append(Replace(Replace(Type.ToCSharp, "[", ""), "]", ""))
             ElseIf Not IsNothing(Value) Then
                 Dim firstChar As String = Left(Value.ToCSharp, 1)
                 If firstChar = """" Then
                     s.Append("string")
                 ElseIf firstChar = "'" Then
                     s.Append("char")
-                ElseIf IsNumeric(Left(Value.ToCSharp, 1)) Then
+                ElseIf Value.ToCSharp = "true" Or Value.ToCSharp = "false" Then
+                    s.Append("bool")
+                ElseIf IsNumeric(Value.ToCSharp) AndAlso InStr(Value.ToCSharp, ".") > 0 Then
+                    s.Append("double")
+                ElseIf IsNumeric(Left(Value.ToCSharp, 1)) Or firstChar = "-" Then
                     s.Append("long")
                 End If
             End If

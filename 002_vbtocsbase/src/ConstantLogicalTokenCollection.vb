@@ -36,7 +36,8 @@ Public Class ConstantLogicalTokenCollection
                         ' DEBUG", which the Replace below tightens to "!DEBUG".
                         parts.Insert(parts.Count - 1, "!")
                     Else
-                        Return parts(parts.Count - 1)
+                        ' C# symbols can't be compared with a value, so the symbol stands alone.
+                        i += 1
                     End If
                 Else
                     parts.Add(st.ToCSharp)

@@ -32,13 +32,13 @@ Public Class DateToken
 
     ''' <summary>
     ''' All # marks are removed. The remaining text is handed unchanged to DateTime.Parse, so the
-    ''' date is interpreted at run time.
+    ''' date is interpreted at run time, month first as VB writes it, whatever the culture.
     ''' </summary>
     Public Overrides ReadOnly Property ToCSharp() As String
         Get
             Dim v As String
             v = Replace(Value, "#", "")
-            v = "DateTime.Parse(""" + v + """)"
+            v = "DateTime.Parse(""" + v + """, System.Globalization.CultureInfo.InvariantCulture)"
             Return v
         End Get
     End Property

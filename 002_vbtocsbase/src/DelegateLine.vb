@@ -123,9 +123,10 @@ Public Class DelegateLine
             End If
         End If
         Type = Nothing
-        ' The last As is used so that an As inside the parameter list is not taken for the return
-        ' type.
+        ' The last As is used, and only when it stands after the parameter list, so that an As
+        ' inside the parameter list is not taken for the return type.
         Dim asIndex As Integer = IndexOfLastTokenType(GetType(AsToken))
+        If leftParen <> -1 AndAlso asIndex > leftParen AndAlso asIndex < DirectCast(Tokens.Contents(leftParen), LeftParenToken).MatchingRightParenToken().LogicalLineIndex Then asIndex = -1
         If asIndex <> -1 Then
             ' An As with nothing after it fails the parse.
             If asIndex = Tokens.ContentsCount - 1 Then

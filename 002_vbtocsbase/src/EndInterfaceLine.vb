@@ -11,7 +11,7 @@ Public Class EndInterfaceLine
     End Sub
     Public Overloads Overrides ReadOnly Property ClosesLine() As Type
         Get
-            Return GetType(NamespaceLine)
+            Return GetType(InterfaceLine)
         End Get
     End Property
 End Class

@@ -76,7 +76,9 @@ Public MustInherit Class ExitAggregrateLine
         'Find out where we should insert the label
         ll = NextLogicalLine
         Do While Not IsNothing(ll)
-            If ll.IsAggregateClosureLine AndAlso CType(ll, AggregateClosureLine).StartingLine.ExitLineType Is Me.GetType Then
+            ' Only the closing line of a block that holds this exit counts, not that of a block
+            ' that starts after it.
+            If ll.IsAggregateClosureLine AndAlso CType(ll, AggregateClosureLine).StartingLine.ExitLineType Is Me.GetType AndAlso ContainingLines.Contains(CType(ll, AggregateClosureLine).StartingLine) Then
                 ' A label already after the closing line is reused rather than adding another.
                 If ll.NextSigificantLine.IsLabelLine Then
                     sLabelName = CType(CType(ll.NextSigificantLine, LabelLine).Name, IdentifierToken).Value

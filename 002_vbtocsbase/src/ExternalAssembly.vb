@@ -23,9 +23,10 @@ Public Class ExternalAssembly
     End Property
     Default Public ReadOnly Property StartingTerm(ByVal t As IdentifierReferenceToken) As Integer
         Get
-            ' Case-insensitive prefix test. Assembly System.Drawing and token System.Drawing.Color
-            ' give 2, the number of name parts; no match gives 0.
-            If Me.Name.ToUpper = Left(t.Value.ToUpper, Me.Name.ToUpper.Length) Then
+            ' Case-insensitive test on whole name parts. Assembly System.Drawing and token
+            ' System.Drawing.Color give 2, the number of name parts; System.DrawingX or no match
+            ' gives 0.
+            If (t.Value.ToUpper & ".").StartsWith(Me.Name.ToUpper & ".") Then
                 Return Split(Me.Name, ".").Length
             End If
             Return 0

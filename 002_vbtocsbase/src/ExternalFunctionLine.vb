@@ -45,10 +45,10 @@ Public Class ExternalFunctionLine
         Dim asPos As Integer
 
         Me.ReturnType = Nothing
-        ' Without an As, ReturnType stays Nothing. An As as the final token has no type after it,
-        ' so parsing fails.
+        ' Without an As after the argument list, ReturnType stays Nothing. An As as the final
+        ' token has no type after it, so parsing fails.
         asPos = Me.IndexOfLastTokenType(GetType(AsToken))
-        If asPos = -1 Then Return True
+        If asPos = -1 OrElse asPos < Me.IndexOfLastTokenType(GetType(RightParenToken)) Then Return True
         If asPos = Me.Tokens.ContentsCount - 1 Then Return False
         Me.ReturnType = New TypeNameToken(Me.Tokens.Contents(asPos + 1))
         Return True
@@ -56,6 +56,8 @@ Public Class ExternalFunctionLine
 #End Region
 #Region "ToCSharp"
     Protected Overrides Function CSharpReturnType() As String
+        ' A Declare Function with no As returns Object.
+        If IsNothing(Me.ReturnType) Then Return "object"
         Return Me.ReturnType.ToCSharp
     End Function
 #End Region

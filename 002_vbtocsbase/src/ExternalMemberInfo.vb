@@ -122,7 +122,7 @@ Public Class ExternalMemberInfo
                     Return et.ResolveTerm(term, identifier)
                 Case MemberTypes.Constructor
                     myConstructorInfo = m_MemberInfo
-                    et = New ExternalType(myConstructorInfo.GetType)
+                    et = New ExternalType(myConstructorInfo.DeclaringType)
                     Return et.ResolveTerm(term, identifier)
                 ' Events, nested types and other kinds resolve nothing.
                 Case Else

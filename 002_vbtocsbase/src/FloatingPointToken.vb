@@ -13,11 +13,11 @@ Public Class FloatingPointToken
     End Sub
 
     ''' <summary>
-    ''' CStr formats the value with the current culture's decimal separator.
+    ''' The value is written with a decimal point, whatever the current culture.
     ''' </summary>
     Public Sub New(ByVal d As Double)
         Me.New()
-        Me.Value = CStr(d)
+        Me.Value = d.ToString(Globalization.CultureInfo.InvariantCulture)
     End Sub
 
     Public Overrides Function IsFloatingPointToken() As Boolean
@@ -44,7 +44,7 @@ Public Class FloatingPointToken
             ' The literal must start with a digit after any sign and contain "E" or ".". For
             ' example, "1.5" and "2E3" match, while ".5" and "15" do not.
             If IsDigit(Left(firstChar, 1)) Then
-                If token.IndexOfAny("E.".ToCharArray) >= 0 Then
+                If token.ToUpper.IndexOfAny("E.".ToCharArray) >= 0 Then
                     Match = True
                 Else
                     Match = False
@@ -57,12 +57,12 @@ Public Class FloatingPointToken
 
     Public Overrides ReadOnly Property ToCSharp() As String
         Get
-            'remove blanks and the R and ! type characters
+            'remove blanks and the R type character; the Single ! becomes C#'s F
             Dim result As String
-            ' For example, "1.5R" becomes "1.5".
+            ' For example, "1.5R" becomes "1.5" and "1.5!" becomes "1.5F".
             result = Replace(Me.Value, " ", "")
             result = Replace(result, "R", "")
-            result = Replace(result, "!", "")
+            result = Replace(result, "!", "F")
             Return result
         End Get
     End Property

@@ -87,6 +87,10 @@ Public Class ForEachLine
                     result.Append(" " & loopTempName)
                     result.Append(Me.LoopControlVariable.ToCSharp)
                 End If
+            Else
+                ' A loop variable that is neither typed nor resolved is declared as object.
+                result.Append("object ")
+                result.Append(Me.LoopControlVariable.ToCSharp)
             End If
 
             result.Append(" in ")

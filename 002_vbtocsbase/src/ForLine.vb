@@ -123,7 +123,7 @@ Public Class ForLine
             result.Append(" = ")
             result.Append(Me.StartExpression.ToCSharp)
             result.Append("; ")
-            ' For example, Step -2 from 10 To 0 gives "for (i = 10; i >= 0; i -= 2)".
+            ' For example, Step -2 from 10 To 0 gives "for (i = 10; i >= 0; i += -2)".
             If tokensSeparator Then
                 result.Append(Me.LoopControlVariable.ToCSharp)
                 result.Append(" >= ")
@@ -133,7 +133,7 @@ Public Class ForLine
                 If stepString = "-1" Then
                     result.Append("--)")
                 Else
-                    result.Append(" -= ")
+                    result.Append(" += ")
                     result.Append(stepString)
                     result.Append(")")
                 End If

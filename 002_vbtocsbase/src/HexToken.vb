@@ -46,7 +46,8 @@ Public Class HexToken
     Public Overrides ReadOnly Property ToCSharp() As String
         Get
             Dim hexValue As String
-            ' For example, "&HFF" becomes "0xFF".
+            ' For example, "&HFF" becomes "0xFF", and "-&HFF" becomes "-0xFF".
+            If HasLeadingSign(Me.Value) Then Return Left(Me.Value, 1) & "0x" & Mid(Me.Value, 4)
             hexValue = Right(Me.Value, Me.Value.Length - 2)
             Return "0x" & hexValue
         End Get

@@ -504,6 +504,7 @@ Public Class IdentifierReferenceToken
             If firstTermUpper = "TRUE" Or firstTermUpper = "FALSE" Then
                 leadingTerm.Definition = New ExternalType(GetType(Boolean))
                 leadingTerm.ResolutionType = ResolutionType.BOOLEAN
+                Exit Sub
             End If
 
             ' Takes the name of the first type line found in ContainingLines.

@@ -23,14 +23,16 @@ Public Class ImplementsLine
     End Property
 
     ''' <summary>
-    ''' Valid only directly inside a class. The names after the keyword replace any Interfaces the
-    ''' class already had.
+    ''' Valid only directly inside a class. The names after the keyword are added to those of any
+    ''' earlier Implements line of the class.
     ''' </summary>
     Protected Overrides Function Parse() As Boolean
         If IsNothing(Parent) Then Return False
 
         If Parent.IsClassLine() Then
-            CType(Parent, ClassLine).Interfaces = New InterfaceNameTokenCollection(Tokens, SecondLogicalToken.LogicalLineIndex, LastLogicalToken.LogicalLineIndex)
+            Dim names As New InterfaceNameTokenCollection(Tokens, SecondLogicalToken.LogicalLineIndex, LastLogicalToken.LogicalLineIndex)
+            If Not IsNothing(CType(Parent, ClassLine).Interfaces) Then names.Contents.InsertRange(0, CType(Parent, ClassLine).Interfaces.Contents)
+            CType(Parent, ClassLine).Interfaces = names
         Else
             Return False
         End If

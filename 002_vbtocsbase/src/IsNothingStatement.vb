@@ -51,7 +51,7 @@ Public Class IsNothingStatement
     Public Overrides ReadOnly Property ToCSharp() As String
         Get
             ' The outer parentheses keep the test grouped inside a larger expression.
-            Return "(" + Expression.ToCSharp + " = null)"
+            Return "(" + Expression.ToCSharp + " == null)"
         End Get
     End Property
 #End Region

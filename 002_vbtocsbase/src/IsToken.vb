@@ -26,8 +26,10 @@ Public Class IsToken
                 Or t2.IsTypeOfToken() And Me.PrevLogicalToken.IsRightParenToken() And Me.PrevThirdLogicalToken.IsLeftParenToken()) Then
                 Return "is"
             End If
-            ' Every other Is is written as "=".
-            Return "="
+            ' Is right after Case or a comma opens a Case comparison, written as "=" for
+            ' CaseExpression to strip; every other Is compares references, written as "==".
+            If Not IsNothing(Me.PrevLogicalToken) AndAlso (Me.PrevLogicalToken.IsCaseToken Or Me.PrevLogicalToken.IsCommaToken) Then Return "="
+            Return "=="
         End Get
     End Property
 #End Region

@@ -406,12 +406,13 @@ Public MustInherit Class LogicalLine
             Dim namespaces As ArrayList = New ArrayList
             Dim p As LogicalLine = Me.Parent
             Do Until IsNothing(p)
+                ' Each namespace is keyed by its full name, as NamespaceLine registers it.
                 If p.IsNamespaceLine Then
-                    namespaces.Add(Me.Namespaces.Item(Me.CurrentNamespace))
+                    namespaces.Add(Me.Namespaces.Item(p.CurrentNamespace & "." & CType(p, NamespaceLine).Name.Value))
                 End If
-                namespaces.Add(Me.Namespaces.Item(Me.Project.RootNamespace))
                 p = p.Parent
             Loop
+            namespaces.Add(Me.Namespaces.Item(Me.Project.RootNamespace))
             Return namespaces
         End Get
     End Property

@@ -1,6 +1,8 @@
 Option Explicit On
 Option Strict On
 
+Imports System.Text.RegularExpressions
+
 Public Class LogicalTokenCollection
     Inherits TokenCollection
 
@@ -20,16 +22,23 @@ Public Class LogicalTokenCollection
 #Region "ToCSharp"
     Public Overrides ReadOnly Property ToCSharp() As String
         Get
-            Dim s As String = MyBase.ToCSharp
+            ' String and character literals are split off (odd indexes) and left as they are.
+            Dim parts() As String = Regex.Split(MyBase.ToCSharp, "(""(?:[^""\\]|\\.)*""|'(?:[^'\\]|\\.)*')")
 
-            ' Visual Basic compares with "=". Every "=" is doubled, then ">=", "<=" and "!=" are
-            ' repaired, so "a >= b" passes through "a >== b". Doubling must come first.
-            s = Replace(s, "=", "==")
-            s = Replace(s, ">==", ">=")
-            s = Replace(s, "<==", "<=")
-            s = Replace(s, "!==", "!=")
+            ' Visual Basic compares with "=". Every "=" outside a literal is doubled, then ">=",
+            ' "<=", "!=" and "==" are repaired, so "a >= b" passes through "a >== b". Doubling must
+            ' come first.
+            For i As Integer = 0 To parts.Length - 1 Step 2
+                Dim s As String = parts(i)
+                s = Replace(s, "=", "==")
+                s = Replace(s, ">==", ">=")
+                s = Replace(s, "<==", "<=")
+                s = Replace(s, "!==", "!=")
+                s = Replace(s, "====", "==")
+                parts(i) = s
+            Next
 
-            Return s
+            Return Join(parts, "")
         End Get
     End Property
 #End Region

@@ -89,7 +89,7 @@ Public Class CompilerErrorCS0117
                 unbracketedExpr = "Interaction.MsgBox"
                 FixMethod = ModFixMethod.FixMethod.CS0117_Well_Known_Case
             Case "IIF"
-                unbracketedExpr = "Interaction.IIfMsgBox"
+                unbracketedExpr = "Interaction.IIf"
                 FixMethod = ModFixMethod.FixMethod.CS0117_Well_Known_Case
             Case "LEFT"
                 unbracketedExpr = "Strings.Left"
@@ -187,7 +187,7 @@ readybuildline:
                 unbracketedExpr = "Interaction.MsgBox"
                 FixMethod = ModFixMethod.FixMethod.CS0117_Well_Known_Case
             Case "IIF"
-                unbracketedExpr = "Interaction.IIfMsgBox"
+                unbracketedExpr = "Interaction.IIf"
                 FixMethod = ModFixMethod.FixMethod.CS0117_Well_Known_Case
             Case "LEFT"
                 unbracketedExpr = "Strings.Left"

@@ -23,6 +23,7 @@ Module ModGuid
                 For Each v As String In GetValues(subkey)
                     valuesToReturn.Add(v)
                 Next
+                subkey.Close()
             Next
 
             Return valuesToReturn

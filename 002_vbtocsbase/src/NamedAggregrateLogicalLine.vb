@@ -157,9 +157,10 @@ Public MustInherit Class NamedAggregrateLogicalLine
 
             'Find element type
             Me.Type = Nothing
-			' The last As is used, so an As inside the arguments is skipped: "Function F(x As
-			' Integer) As String" gives String.
+			' The last As is used, and only when it stands outside the arguments: "Function F(x As
+			' Integer) As String" gives String, and "Function F(x As Integer)" has no As.
 			typeIndex = Me.IndexOfLastTokenType(GetType(AsToken))
+            If leftParenIndex <> -1 AndAlso typeIndex > leftParenIndex AndAlso typeIndex < argsIndex Then typeIndex = -1
             If typeIndex = -1 Then
                 'The routine elements return or the property elements value are not required to have
                 '"As Type" and will default to object if not specified.

@@ -35,7 +35,26 @@ Public Class NextLine
             Loop
             curLine.IsClosed = True
             StartingLine = curLine
+            ' "Next j, i" closes one more enclosing loop for each further variable.
+            For j = 2 To nbr
+                If IsNothing(curLine.Parent) Then Exit For
+                curLine = curLine.Parent
+                curLine.IsClosed = True
+            Next
             Return curLine.Parent
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' One closing brace for each loop closed.
+    ''' </summary>
+    Public Overrides ReadOnly Property ToCSharp() As String
+        Get
+            Dim s As String = "}"
+            For j As Integer = 2 To Me.NbrNextVariables
+                s &= vbNewLine & "}"
+            Next
+            Return s
         End Get
     End Property
 

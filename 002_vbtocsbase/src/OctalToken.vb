@@ -40,9 +40,11 @@ Public Class OctalToken
 
     Public Overrides ReadOnly Property ToCSharp() As String
         Get
-            ' Drops the first two characters and prefixes 0, so "&O17" gives "017".
+            ' C# has no octal literals, so the digits after "&O" are written in decimal: "&O17"
+            ' gives "15", and "-&O17" gives "-15".
+            If HasLeadingSign(Me.Value) Then Return Left(Me.Value, 1) & CStr(System.Convert.ToInt64(Mid(Me.Value, 4), 8))
             Dim s As String = Right(Me.Value, Me.Value.Length - 2)
-            Return "0" & s
+            Return CStr(System.Convert.ToInt64(s, 8))
         End Get
     End Property
 

@@ -298,12 +298,13 @@ Public Class PhysicalLine
                             currentLogicalToken = ""
                             Exit For
 
-                        ' IsRemark is given the rest of the line from this character on.
+                        ' IsRemark is given the rest of the line from this character on; REM counts
+                        ' only at the start of a token, not inside a name such as lorem.
                         Case "R"c
                             ' if we encounter a remark then everything from here on is a comment
                             ' the token and comment tokens are added, and the
                             ' line is not parsed any more
-                            If IsRemark(Mid(l, i + 1)) Then
+                            If currentLogicalToken = "" AndAlso IsRemark(Mid(l, i + 1)) Then
                                 AddToken(currentLogicalToken, positionInLine, logicalLine)
                                 ' Text exists beyond "REM" plus its separator only when u > i + 3.
                                 ' Mid(l, i + 5) then skips both. For "REM note" at i = 0 the
@@ -327,7 +328,7 @@ Public Class PhysicalLine
                             ' if we encounter a remark then everything from here on is a comment
                             ' the token and comment tokens are added, and the
                             ' line is not parsed any more
-                            If IsRemark(Mid(l, i + 1)) Then
+                            If currentLogicalToken = "" AndAlso IsRemark(Mid(l, i + 1)) Then
                                 AddToken(currentLogicalToken, positionInLine, logicalLine)
                                 If u > i + 3 Then
                                     AddCommentToken(Mid(l, i + 5), i + 1, logicalLine)
@@ -342,9 +343,9 @@ Public Class PhysicalLine
                             End If
 
                             ' handle operator characters here
-                        Case "+"c
+                        Case "+"c, "-"c
                             ' This should end one token and begin a new one
-                            ' one exception - exponential notation.  + can only be part of
+                            ' one exception - exponential notation.  + or - can only be part of
                             ' exponential notation if it follows a number ending with the character "e"
                             If (currentLogicalToken.Length > 1) AndAlso _
                             ((Right(currentLogicalToken, 1).ToUpper = "E") And _
@@ -364,20 +365,13 @@ Public Class PhysicalLine
                                 End If
 
                             Else
-                                ' just a plain old +, end the current token and start
+                                ' just a plain old + or -, end the current token and start
                                 ' a new one with it
                                 AddToken(currentLogicalToken, positionInLine, logicalLine)
-                                ' Kept pending so a following = can make +=.
+                                ' Kept pending so a following = can make += or -=.
                                 currentLogicalToken = CStr(cc)
                                 positionInLine = i
                             End If
-
-                        ' Like +, the operator is held pending so -= can form.
-                        Case "-"c
-                            ' This should end one token and begin a new one
-                            AddToken(currentLogicalToken, positionInLine, logicalLine)
-                            currentLogicalToken = CStr(cc)
-                            positionInLine = i
 
                         Case "*"c
                             ' This should end one token and begin a new one
@@ -394,36 +388,35 @@ Public Class PhysicalLine
 
                         Case "&"c
                             ' What we do here depends on the context.
-                            If i > 0 Then
-                                ' No space before & means it is part of the token being built, so
-                                ' it is appended.
-                                If a(i - 1) <> " "c Then
-                                    ' This & is in the middle of a long number or identifier,
-                                    ' so just append it
-                                    currentLogicalToken = currentLogicalToken & cc
+                            ' No space before & means it is part of the token being built, so
+                            ' it is appended. At the start of a line, as on a continued line, it
+                            ' is an operator.
+                            If i > 0 AndAlso a(i - 1) <> " "c Then
+                                ' This & is in the middle of a long number or identifier,
+                                ' so just append it
+                                currentLogicalToken = currentLogicalToken & cc
 
-                                Else
-                                    AddToken(currentLogicalToken, positionInLine, logicalLine)
-                                    If i < u Then
-                                        ' &O and &H begin octal and hex literals, and &= is an
-                                        ' assignment. All three keep & pending so the rest joins
-                                        ' it.
-                                        If (a(i + 1) = "O"c Or a(i + 1) = "H"c Or a(i + 1) = "="c) Then
-                                            ' the start of an octal or hex constant or of "&="
-                                            currentLogicalToken = CStr(cc)
-                                            positionInLine = i
-                                        Else
-                                            ' a string concatenation
-                                            AddConcatenationToken(i, logicalLine)
-                                            currentLogicalToken = ""
-                                            positionInLine = i + 1
-                                        End If
-
+                            Else
+                                AddToken(currentLogicalToken, positionInLine, logicalLine)
+                                If i < u Then
+                                    ' &O and &H begin octal and hex literals, and &= is an
+                                    ' assignment. All three keep & pending so the rest joins
+                                    ' it.
+                                    If (a(i + 1) = "O"c Or a(i + 1) = "H"c Or a(i + 1) = "="c) Then
+                                        ' the start of an octal or hex constant or of "&="
+                                        currentLogicalToken = CStr(cc)
+                                        positionInLine = i
                                     Else
-                                        ' this is at the very end of the line
+                                        ' a string concatenation
                                         AddConcatenationToken(i, logicalLine)
                                         currentLogicalToken = ""
+                                        positionInLine = i + 1
                                     End If
+
+                                Else
+                                    ' this is at the very end of the line
+                                    AddConcatenationToken(i, logicalLine)
+                                    currentLogicalToken = ""
                                 End If
                             End If
 

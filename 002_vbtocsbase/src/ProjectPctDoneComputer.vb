@@ -111,13 +111,13 @@ Public Class ProjectPctDoneComputer
         Try
             SR = New StreamReader(Application.StartupPath & "\prjweights.txt")
         Catch e As Exception
-            Dim SW As StreamWriter
-            SW = New StreamWriter(Application.StartupPath & "\prjweights.txt")
-            For i As Integer = 0 To 20
-                SW.WriteLine("20")
-            Next
-            SW.Close()
             Try
+                Dim SW As StreamWriter
+                SW = New StreamWriter(Application.StartupPath & "\prjweights.txt")
+                For i As Integer = 0 To 20
+                    SW.WriteLine("20")
+                Next
+                SW.Close()
                 SR = New StreamReader(Application.StartupPath & "\prjweights.txt")
             Catch z As Exception
                 Return  'file not appearing!?!

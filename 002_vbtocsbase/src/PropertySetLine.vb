@@ -154,8 +154,9 @@ Public Class PropertySetLine
                 If ArgumentString <> "" Then
                     ArgumentString = ArgumentString & ", "
                 End If
-                ' Without a parameter name, the value parameter is called "value".
-                ArgumentString += Me.TypeName.ToCSharp & " value"
+                ' Without a parameter name, the value parameter is called "value" and has the
+                ' property's type.
+                ArgumentString += PL.Type.ToCSharp & " value"
 
             End If
 

@@ -82,8 +82,9 @@ Public Class ReDimLine
             End If
         End If
 
-        NewFirstToken = NewFirstToken.NextLogicalToken
         ' A ReDim with no array name after the keyword fails to parse.
+        If IsNothing(NewFirstToken) Then Return False
+        NewFirstToken = NewFirstToken.NextLogicalToken
         If IsNothing(NewFirstToken) Then Return False
 
         Me.Name = NewFirstToken

@@ -207,7 +207,7 @@ Public Class SimpleIfThenLine
             Dim elseThenLine As LogicalLine = elseThenUL.ClassifyLine()
 
             tcoll.Line = elseThenLine
-            ifLine.Tokens.Line = elseThenLine
+            elseThenLine.Tokens.Line = elseThenLine
 
             If elseThenLine.Parent IsNot Nothing Then
                 elseThenLine.Parent.LogicalLines.Add(elseThenLine)

@@ -106,7 +106,7 @@ Public Class SubLine
             ' always public, ignores the other modifiers and puts "{" on the same line. With
             ' no enclosing type line, it falls through to "void New".
             If nm.ToUpper = "NEW" And Not IsNothing(lgl) Then
-                While Not IsNothing(lgl) And Not lgl.IsTypeLine
+                While Not IsNothing(lgl) AndAlso Not lgl.IsTypeLine
                     lgl = lgl.Parent
                 End While
                 If Not IsNothing(lgl) Then

@@ -386,14 +386,17 @@ Public Class TargetLine
 
 
     ''' <summary>
-    ''' Walks backwards starting from the previous line. Returns Nothing if the start of the
-    ''' list is reached.
+    ''' Walks backwards starting from the previous line, past any switch whose braces close
+    ''' before this line. Returns Nothing if the start of the list is reached.
     ''' </summary>
     Private Function FindPrevSwitchStatement() As TargetLine
         Try
             Dim tl As TargetLine
+            Dim bracketCount As Integer = 0
             tl = PreviousTargetLine()
-            While Not tl.IsSwitchStatement
+            While Not (tl.IsSwitchStatement And bracketCount = -1)
+                If tl.IsEndingBracket Then bracketCount += 1
+                If tl.IsStartingBracket Then bracketCount -= 1
                 tl = tl.PreviousTargetLine
                 If IsNothing(tl) Then Return Nothing
             End While
@@ -514,8 +517,12 @@ Public Class TargetLine
         'Reconnect links
         collBegin = PreviousTargetLine()
         ' The removed case line and body keep their own links. That lets FindDefaultStatement
-        ' below still walk forward from this line.
-        collEnd = CType(caseBlock.Item(caseBlock.Count - 1), TargetLine).NextTargetLine
+        ' below still walk forward from this line. An empty body ends at this line.
+        If caseBlock.Count = 0 Then
+            collEnd = NextTargetLine()
+        Else
+            collEnd = CType(caseBlock.Item(caseBlock.Count - 1), TargetLine).NextTargetLine
+        End If
         collBegin.NextTargetLine = collEnd
         collEnd.PreviousTargetLine = collBegin
 
@@ -524,9 +531,11 @@ Public Class TargetLine
         defaultTL = FindDefaultStatement()
         If IsNothing(defaultTL) Then Exit Sub
 
-        ' Inserted at index 0 so the new "default:" comes before the if line.
+        ' Inserted at index 0 so the new "default:" comes before the if line. The new section
+        ' ends with a break, as C# requires.
         If defaultTL.IsEndingBracket Then
             targetLines.Contents.Insert(0, New TargetLine("default:", Me.LogicalLine))
+            targetLines.Add(New TargetLine("break;", Me.LogicalLine))
         End If
 
         If defaultTL.IsEndingBracket Then

@@ -156,13 +156,17 @@ Public Class TargetLineCollection
                 t = CType(Contents.Item(ix), TargetLine)
 
                 ' The first line's PreviousTargetLine and the last line's NextTargetLine are
-                ' not assigned here; they keep whatever they held.
+                ' cleared, so no link leads out of the collection.
                 If ix > 0 Then
                     t.PreviousTargetLine = CType(Contents(ix - 1), TargetLine)
+                Else
+                    t.PreviousTargetLine = Nothing
                 End If
 
                 If ix < N - 1 Then
                     t.NextTargetLine = CType(Contents(ix + 1), TargetLine)
+                Else
+                    t.NextTargetLine = Nothing
                 End If
             Next
         End If

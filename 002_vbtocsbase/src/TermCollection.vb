@@ -167,9 +167,6 @@ Public Class TermCollection
 
             ' An empty collection converts to "".
             If ContentsCount = 0 Then Return ""
-            ' The "@" makes the C# a verbatim identifier, so a name bracketed in VB stays
-            ' usable when it matches a C# keyword.
-            If IsSpecialName Then s &= "@"
 
             Dim ft As Term = Contents(0)
 
@@ -198,6 +195,9 @@ Public Class TermCollection
                 Else
                     s &= ft.ToCSharp(True)
                 End If
+                ' The "@" makes the C# a verbatim identifier, so a name bracketed in VB stays
+                ' usable when it matches a C# keyword. It goes on the name, after any module.
+                If IsSpecialName Then s = Left(s, InStrRev(s, ".")) & "@" & Mid(s, InStrRev(s, ".") + 1)
 
                 'clip dotted namespaces to terms and add the terms to the context
                 'so the singe terms will not replace them (we prefer the entire dotted 

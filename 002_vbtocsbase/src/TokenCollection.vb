@@ -245,7 +245,7 @@ Public Class TokenCollection
             Dim tokenIndex As Integer
             Dim t As Token
 
-            If ContentsCount = 0 Then Return -1
+            If ContentsCount = 0 OrElse IsNothing(FirstLogicalToken) Then Return -1
             For tokenIndex = Max(startIndex, _
             FirstLogicalToken.LogicalLineIndex) To LastLogicalToken.LogicalLineIndex
                 t = DirectCast(Contents(tokenIndex), Token)
@@ -278,7 +278,7 @@ Public Class TokenCollection
             Dim tokenIndex As Integer
             Dim t As Token
 
-            For tokenIndex = FirstLogicalToken.LogicalLineIndex To LastLogicalToken.LogicalLineIndex
+            For tokenIndex = Max(startIndex, FirstLogicalToken.LogicalLineIndex) To LastLogicalToken.LogicalLineIndex
                 t = DirectCast(Contents(tokenIndex), Token)
                 If t.GetType.IsSubclassOf(tokenType) Then Return tokenIndex
             Next tokenIndex

@@ -450,8 +450,9 @@ Public Class VBFile
 						If (aLogicalLine.PreviousLogicalLine.IsSimpleIfThenLine) Then
 							' The label sits just before Next, so this acts as a continue.
 							GoTo EndOfApplicationGeneration
-                        ElseIf aLogicalLine.IsElseLine And (Not IsNothing(aLogicalLine.PreviousLogicalLine.PreviousLogicalLine)) Then
-                            If (aLogicalLine.PreviousLogicalLine.PreviousLogicalLine.IsSimpleIfThenLine) Then
+                        ElseIf Not IsNothing(aLogicalLine.PreviousLogicalLine.PreviousLogicalLine) Then
+                            ' The Else line, then the else-branch, of a single-line If.
+                            If aLogicalLine.IsElseLine And aLogicalLine.PreviousLogicalLine.PreviousLogicalLine.IsSimpleIfThenLine Then
                                 GoTo EndOfApplicationGeneration
                             ElseIf Not IsNothing(aLogicalLine.PreviousLogicalLine.PreviousLogicalLine.PreviousLogicalLine) Then
                                 If aLogicalLine.PreviousLogicalLine.IsElseLine Then

@@ -737,6 +737,7 @@ Public Class VBProjectFile
             nbrProcessed += 1
             Me.PctDoneComputer.SetCurrentTaskPctDone(nbrProcessed, nbrToProcess)
         Next subLine
+        Me.PctDoneComputer.EndTask()
     End Sub
 
     Public Function TargetDirectory() As String

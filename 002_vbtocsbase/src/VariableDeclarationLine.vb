@@ -178,8 +178,7 @@ Public Class VariableDefinition
             If Not IsNothing(Type) Then
                 ' Brackets are removed from the type, so an escaped name written as [Name] becomes
                 ' Name.
-                sb.Append(Replace(Type.ToCSharp, "[", ""))
-                sb.Replace("]", "")
+                sb.Append(Replace(Replace(Type.ToCSharp, "[", ""), "]", ""))
             End If
 
             If Not IsNothing(ArrayDefinition) Then sb.Append(ArrayDefinition.ToCSharp)

@@ -16,11 +16,11 @@ Public Class VbCrLfToken
 	End Property
 
     ''' <summary>
-    ''' Yields the C# string literal "\n", a single line feed.
+    ''' Yields the C# string literal "\r\n", a carriage return and a line feed.
     ''' </summary>
     Public Overrides ReadOnly Property ToCSharp() As String
         Get
-            Return """\n"""
+            Return """\r\n"""
         End Get
     End Property
 

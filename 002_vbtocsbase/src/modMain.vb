@@ -873,6 +873,10 @@ Public Module ModMain
                     Return "0"
                 Case "INTEGER"
                     Return "0"
+                Case "BYTE", "DOUBLE", "FLOAT", "DECIMAL"
+                    Return "0"
+                Case "DATETIME"
+                    Return "DateTime.MinValue"
                 Case "CHAR"
                     Return "System.Convert.ToChar(0)"
                 Case "STRING"
@@ -1113,6 +1117,8 @@ RestartRemoveParen:
 
         Try
             Dim currentString As String
+            ' The text already replaced, which is not searched again.
+            Dim doneString As String = ""
 
             currentString = str
 
@@ -1122,12 +1128,19 @@ RestartRemoveParen:
                 theLocation = SearchCSharpLineFor(currentString, fromString)
 
                 If theLocation = 0 Then
-                    Return currentString
+                    Return doneString & currentString
                 End If
 
                 ' theLocation is 1-based, so Left keeps theLocation - 1 characters before the
-                ' match. Mid continues right after the match.
-                currentString = Left(currentString, theLocation - 1) & toString & Mid(currentString, theLocation + fromString.Length)
+                ' match. Mid continues right after the match. The whole text is searched again,
+                ' unless the replacement holds the searched text: that would never end, so the
+                ' text up to the replacement is set aside.
+                If InStr(toString, fromString) > 0 Then
+                    doneString &= Left(currentString, theLocation - 1) & toString
+                    currentString = Mid(currentString, theLocation + fromString.Length)
+                Else
+                    currentString = Left(currentString, theLocation - 1) & toString & Mid(currentString, theLocation + fromString.Length)
+                End If
             End While
         Catch ex As Exception
             HandleException(ex)
@@ -1173,7 +1186,7 @@ RestartRemoveParen:
             Next
 
             ' Assume that all whitespace in s is 1 char as the above tests are checking.
-            If start = 0 Then
+            If start = 0 And i = s.Length - 1 Then
                 Return s
             End If
 

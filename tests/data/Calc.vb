@@ -10,4 +10,8 @@ Module Calc
         Return s
     End Function
 
+    Function Mask(ByVal a As Object, ByVal b As Object) As Object
+        Return a And b
+    End Function
+
 End Module
