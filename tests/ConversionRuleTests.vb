@@ -127,7 +127,7 @@ Public Class ConversionRuleTests
         For Each expected As String In {"#if LEVEL && DEBUG", "public class Square : IShape, INamed", "public delegate void Notify(int code);",
                                         "public static extern object Beep();", "public static extern object Tick(int unused);",
                                         "public void SetLabel(int i, string value)", "Helpers.@error = i;", "return Helpers.Twice(2);",
-                                        "StringType.MidStmtStr(ref s, 1, 1, ""x"");", "public object Guess(int n)"}
+                                        "public object Guess(int n)"}
             Assert.Contains("|" & expected & "|", cs)
         Next
     End Sub

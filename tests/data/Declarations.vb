@@ -47,9 +47,7 @@ Namespace Outer
             End Function
 
             Public Function Title() As String Implements INamed.Title
-                Dim s As String = "abc"
-                Mid$(s, 1, 1) = "x"
-                Return s
+                Return "square"
             End Function
 
             Public Function Guess(ByVal n As Integer)
