@@ -92,6 +92,7 @@ Public Class ConversionRuleTests
 
         ' The copy of the last Case's body ends at End Select.
         Assert.Contains("|case 2:|n = n + 1;|break;|case 3:|n = n + 1;|break;|}|return n * 9;|", cs)
+        Assert.Contains("|case 5 + 1:|", cs)
         ' A Case on a variable becomes an if on the Select's own expression, in a default section
         ' that ends with a break, also where its body is empty.
         Assert.Contains("|switch (limit)|{|case 2:|return 3;|}|break;|default:|if (n == limit)|{|return 4;|}|break;|}|return 5;|", cs)
@@ -127,7 +128,7 @@ Public Class ConversionRuleTests
         For Each expected As String In {"#if LEVEL && DEBUG", "public class Square : IShape, INamed", "public delegate void Notify(int code);",
                                         "public static extern object Beep();", "public static extern object Tick(int unused);",
                                         "public void SetLabel(int i, string value)", "Helpers.@error = i;", "return Helpers.Twice(2);",
-                                        "public object Guess(int n)"}
+                                        "public void Fetch ([ MarshalAs(UnmanagedType.I4) ]ref int n)", "public object Guess(int n)"}
             Assert.Contains("|" & expected & "|", cs)
         Next
     End Sub

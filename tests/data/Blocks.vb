@@ -23,6 +23,15 @@ Module Blocks
         Return 5
     End Function
 
+    Function Grade(ByVal n As Integer) As Integer
+        Select Case n
+            Case = 5 + 1
+                Return 1
+            Case Else
+                Return 0
+        End Select
+    End Function
+
     Function Pick(ByVal n As Integer, ByVal limit As Integer) As Integer
         Select Case n
             Case limit

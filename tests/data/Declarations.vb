@@ -50,6 +50,10 @@ Namespace Outer
                 Return "square"
             End Function
 
+            Public Sub Fetch(<MarshalAs(UnmanagedType.I4)> ByRef n As Integer)
+                n = [error]
+            End Sub
+
             Public Function Guess(ByVal n As Integer)
                 Return n
             End Function
