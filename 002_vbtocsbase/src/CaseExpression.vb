@@ -30,10 +30,10 @@ Public Class CaseExpression
                 Return "case " & Me.ThirdToken.ToCSharp & ":"
             End If
             s = MyBase.ToCSharp & ":"
-            ' Strips leading "IS " and "= " from the joined text, case-insensitively and as many
-            ' times as they appear.
+            ' Strips leading "IS ", "== " (Is as written) and "= " from the joined text,
+            ' case-insensitively and as many times as they appear.
             Do
-                If Strings.Left(s, 3).ToUpper = "IS " Then
+                If Strings.Left(s, 3).ToUpper = "IS " Or Strings.Left(s, 3) = "== " Then
                     s = Strings.Right(s, s.Length - 3)
                 ElseIf Strings.Left(s, 2).ToUpper = "= " Then
                     s = Strings.Right(s, s.Length - 2)

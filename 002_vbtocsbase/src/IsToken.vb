@@ -26,9 +26,8 @@ Public Class IsToken
                 Or t2.IsTypeOfToken() And Me.PrevLogicalToken.IsRightParenToken() And Me.PrevThirdLogicalToken.IsLeftParenToken()) Then
                 Return "is"
             End If
-            ' Is right after Case or a comma opens a Case comparison, written as "=" for
-            ' CaseExpression to strip; every other Is compares references, written as "==".
-            If Not IsNothing(Me.PrevLogicalToken) AndAlso (Me.PrevLogicalToken.IsCaseToken Or Me.PrevLogicalToken.IsCommaToken) Then Return "="
+            ' Every other Is compares references, written as "==". In a Case clause CaseExpression
+            ' strips it.
             Return "=="
         End Get
     End Property
