@@ -42,7 +42,8 @@ Public Class ReportListView
         Dim i As ListViewItem
 
         For Each i In Items
-            ' Matching ignores case and surrounding spaces. The first match wins.
+            ' Matching ignores case and surrounding spaces. The first match wins. A row without a
+            ' Tag compares as blank.
             If Trim(CStr(i.Tag)).ToUpper = Trim(tag.ToUpper) Then
                 Return i
             End If
