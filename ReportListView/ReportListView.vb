@@ -186,8 +186,7 @@ Public Class ReportListView
                         ' kept for the rest of this partition.
                         If Not IsNumeric(szItem) Then szItem = "0"
                         If Not IsNumeric(szPivot) Then szPivot = "0"
-                        Dim di As Double = CDbl(szItem)
-                        If di.CompareTo(CDbl(szPivot)) > 0 Then Exit While
+                        If CDbl(szItem).CompareTo(CDbl(szPivot)) > 0 Then Exit While
 
                 End Select
 
@@ -211,8 +210,7 @@ Public Class ReportListView
                     Case NUM_SORT
                         If Not IsNumeric(szItem) Then szItem = "0"
                         If Not IsNumeric(szPivot) Then szPivot = "0"
-                        Dim di As Double = CDbl(szItem)
-                        If di.CompareTo(CDbl(szPivot)) <= 0 Then Exit While
+                        If CDbl(szItem).CompareTo(CDbl(szPivot)) <= 0 Then Exit While
 
                 End Select
 
@@ -260,7 +258,7 @@ Public Class ReportListView
 
 
     Public Sub Load(ByVal rows As ArrayList, Optional ByVal tag As String = "")
-        Dim i, j As Integer
+        Dim j As Integer
         Dim lvi As ListViewItem
         Dim ht As Hashtable
         Dim col As String
