@@ -120,14 +120,14 @@ NextReference:
         Dim lastLine As Integer = -1
         CompilerResults.CompilerErrors.SortErrors()
         For Each ce As CompilerError In CompilerResults.CompilerErrors.Contents
-            If ce.g.Line <> lastLine Then
+            If ce.CodeDomError.Line <> lastLine Then
                 If ce.Fix() Then
                     anyFixed = True
-                    lastLine = ce.g.Line
+                    lastLine = ce.CodeDomError.Line
                 End If
             End If
             ' Every error raises an event, whether or not it was fixed.
-            RaiseConversionEvent(ModConversionEventTypes.ConversionEventType.CompilerError, ce, Nothing, ce.g.ErrorText)
+            RaiseConversionEvent(ModConversionEventTypes.ConversionEventType.CompilerError, ce, Nothing, ce.CodeDomError.ErrorText)
         Next
         If anyFixed Then
             Dim sw As System.IO.StreamWriter

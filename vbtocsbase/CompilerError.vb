@@ -43,10 +43,10 @@ Public MustInherit Class CompilerError
 
        Public Sub New(ByVal ce As System.CodeDom.Compiler.CompilerError, ByVal project As VBProjectFile)
            Me.New()
-           Me.g = ce
+           Me.CodeDomError = ce
            Me.Project = project
-           ' g and Project must be set first, since FindTargetLine reads both. LineText keeps
-           ' this text after Fix replaces TargetLine.Text.
+           ' CodeDomError and Project must be set first, since FindTargetLine reads both.
+           ' LineText keeps this text after Fix replaces TargetLine.Text.
            Me.TargetLine = Me.FindTargetLine()
            If Not IsNothing(Me.TargetLine) Then
                Me.m_LineText = Me.TargetLine.Text
@@ -140,7 +140,7 @@ Public MustInherit Class CompilerError
            End Set
        End Property
 
-       Public Property g() As CodeDom.Compiler.CompilerError
+       Public Property CodeDomError() As CodeDom.Compiler.CompilerError
            Get
                Return m_CompilerError
            End Get
@@ -158,7 +158,7 @@ Public MustInherit Class CompilerError
            Try
                Dim file As VBFile = Me.VBFile()
                If IsNothing(file) Then Return Nothing
-               Dim lineNumber As Integer = Me.g.Line
+               Dim lineNumber As Integer = Me.CodeDomError.Line
                If lineNumber = 0 Then Return Nothing
                Return CType(file.TargetLines.Item(lineNumber - 1), TargetLine)
            Catch e As System.Exception
@@ -175,7 +175,7 @@ Public MustInherit Class CompilerError
        ''' returns Nothing.
        ''' </summary>
        Public Function VBFile() As VBFile
-           Dim fileName As String = Me.g.FileName
+           Dim fileName As String = Me.CodeDomError.FileName
            If fileName = "" Then Return Nothing
            If fileName.StartsWith(Project.TargetDirectory) Then fileName = Mid(fileName, Project.TargetDirectory.Length + 1)
            fileName = Left(fileName.ToUpper(), fileName.Length - 3) & ".VB"
@@ -215,7 +215,7 @@ Public MustInherit Class CompilerError
                Dim fixedText As String = Me.FixLine()
                ' Only FixLine is timed.
                t = Now.Ticks - t
-               Dim key As String = Me.g.ErrorNumber
+               Dim key As String = Me.CodeDomError.ErrorNumber
                If CompilerError.Timings.ContainsKey(key) Then
                    CompilerError.Timings.Item(key) = CLng(CompilerError.Timings.Item(key)) + t
                    CompilerError.Counts.Item(key) = CInt(CompilerError.Counts(key)) + 1
@@ -259,7 +259,7 @@ Public MustInherit Class CompilerError
                Dim t As Long = Now.Ticks
                Dim fixedText As String = Me.RefixLine()
                t = Now.Ticks - t
-               Dim key As String = Me.g.ErrorNumber
+               Dim key As String = Me.CodeDomError.ErrorNumber
                If CompilerError.Timings.ContainsKey(key) Then
                    CompilerError.Timings.Item(key) = CLng(CompilerError.Timings.Item(key)) + t
                    CompilerError.Counts.Item(key) = CInt(CompilerError.Counts(key)) + 1
@@ -289,7 +289,7 @@ Public MustInherit Class CompilerError
        End Function
 
        Public Function Column() As Integer
-           Return g.Column
+           Return CodeDomError.Column
        End Function
 
        ''' <summary>
@@ -297,7 +297,7 @@ Public MustInherit Class CompilerError
        ''' </summary>
        ''' <returns>Returns the error text, with mcs's opening quote (`x') read as csc's ('x').</returns>
        Public Function ErrorText() As String
-           Return Replace(g.ErrorText, "`", "'")
+           Return Replace(CodeDomError.ErrorText, "`", "'")
        End Function
 
        ''' <summary>
@@ -436,7 +436,7 @@ Public MustInherit Class CompilerError
        End Function
 
        Public Function ErrorNumberAsInteger() As Integer
-           Dim str As String = g.ErrorNumber
+           Dim str As String = CodeDomError.ErrorNumber
            ' "CS0029" becomes "0029" and then 29. CInt throws if what remains is not numeric.
            str = Replace(str, "CS", "")
            Return CInt(str)

@@ -20,7 +20,7 @@ Public Class CompilerErrorCS0201
 
         ' Only applies right after a CS0117 fix that turned parens into brackets. Refix is called
         ' only when both earlier tests pass, since And and AndAlso bind left to right.
-        If lastFix.CompilerError.g.ErrorNumber = "CS0117" _
+        If lastFix.CompilerError.CodeDomError.ErrorNumber = "CS0117" _
         And lastFix.CompilerError.FixMethod = ModFixMethod.FixMethod.CS0117_Replace_Parens_With_Brackets _
         AndAlso lastFix.CompilerError.Refix() Then
 

@@ -25,7 +25,7 @@ Public Class CompilerErrorCS1510
         appropriateFix = LastCompilerErrorFix()
 
         'looking for CS1503 error fix
-        If Not IsNothing(appropriateFix) AndAlso appropriateFix.CompilerError.g.ErrorNumber = "CS1503" Then
+        If Not IsNothing(appropriateFix) AndAlso appropriateFix.CompilerError.CodeDomError.ErrorNumber = "CS1503" Then
             Dim ce1503 As CompilerErrorCS1503
             ce1503 = CType(appropriateFix.CompilerError, CompilerErrorCS1503)
 

@@ -10,7 +10,7 @@ Public Class CompilerErrorCollection
      Function NumberErrors() As Integer
          Dim errorCount As Integer = 0
          For Each ce As CompilerError In Contents
-             If Not ce.g.IsWarning Then
+             If Not ce.CodeDomError.IsWarning Then
                  errorCount += 1
              End If
          Next
@@ -20,7 +20,7 @@ Public Class CompilerErrorCollection
      Public Function NumberWarnings() As Integer
          Dim warningCount As Integer = 0
          For Each ce As CompilerError In Contents
-             If ce.g.IsWarning Then
+             If ce.CodeDomError.IsWarning Then
                  warningCount += 1
              End If
          Next
@@ -41,7 +41,7 @@ Public Class CompilerErrorCollection
              For i = 1 To Me.ContentsCount - 1
                  e1 = CType(Contents(i), CompilerError)
                  e2 = CType(Contents(i - 1), CompilerError)
-                 If e1.g.Line = e2.g.Line AndAlso e1.ErrorNumberAsInteger < e2.ErrorNumberAsInteger Then
+                 If e1.CodeDomError.Line = e2.CodeDomError.Line AndAlso e1.ErrorNumberAsInteger < e2.ErrorNumberAsInteger Then
                      Dim temp As CompilerError = e2
                      Contents(i - 1) = Contents(i)
                      Contents(i) = temp

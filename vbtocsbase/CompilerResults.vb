@@ -18,11 +18,11 @@ Public Class CompilerResults
     ''' </summary>
     Public Sub New(compilerResults As System.CodeDom.Compiler.CompilerResults, project As VBProjectFile)
         Me.New()
-        Me.f = compilerResults
+        Me.CodeDomResults = compilerResults
         Me.Project = project
 
         Dim o As System.CodeDom.Compiler.CompilerError
-        For Each o In f.Errors
+        For Each o In CodeDomResults.Errors
             Me.CompilerErrors.Add(CompilerError.CreateCompilerErrorClass(o, project))
         Next
     End Sub
@@ -51,7 +51,7 @@ Public Class CompilerResults
         End Set
     End Property
 
-    Public Property f As System.CodeDom.Compiler.CompilerResults
+    Public Property CodeDomResults As System.CodeDom.Compiler.CompilerResults
         Get
             Return m_CompilerResults
         End Get
@@ -69,7 +69,7 @@ Public Class CompilerResults
         Dim s As Long = 0
         Dim multiplier As Integer = 1
         For Each e As CompilerError In CompilerErrors.Contents
-            s += multiplier * (e.g.Column + 2 * e.g.Line + 3 * ExtractNumber(e.g.ErrorNumber))
+            s += multiplier * (e.CodeDomError.Column + 2 * e.CodeDomError.Line + 3 * ExtractNumber(e.CodeDomError.ErrorNumber))
             multiplier += 2
         Next
         Return s
