@@ -1,4 +1,4 @@
-Public Class CintToken
+Public Class CIntToken
     Inherits BuiltInFunctionToken
 
 #Region " Constructors "

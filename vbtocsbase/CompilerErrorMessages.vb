@@ -586,27 +586,27 @@ Public Class CompilerErrorCS0118
         Dim S, T As String
 
         ' An exact match on these two messages replaces the identifier at the column with
-        ' Strings.Left or Strings.Right. Any other text goes to the general checks at xx.
+        ' Strings.Left or Strings.Right. Any other text goes to the general checks below.
         Select Case ErrorText()
             Case "'System.Windows.Forms.Control.Left' denotes a 'property' where a 'method' was expected"
                 S = "Strings.Left"
             Case "'System.Windows.Forms.Control.Right' denotes a 'property' where a 'method' was expected"
                 S = "Strings.Right"
             Case Else
-                GoTo xx
+                GoTo generalchecks
         End Select
         LineAfterColumn = Me.LineAfterColumn
         LineBeforeColumn = Me.LineBeforeColumn
         T = LineBeforeColumn & S & Mid(LineAfterColumn, IdentifierLength(LineAfterColumn) + 1)
         Fixed = True
         Return T
-xx:     DNName = DenotesName()
+generalchecks: DNName = DenotesName()
         EXName = ExpectedName()
         If (DNName = "property" Or DNName = "variable" Or DNName = "field") And EXName = "method" Then
             Return FixFoundPropertyWhereMethodWasExpected()
         End If
         If DNName = "property" And EXName = "class" Then Return FixFoundPropertyWhereClassWasExpected()
-        If DNName = "field" And EXName = "class" Then Return fixfoundfieldwhereclasswasexpected()
+        If DNName = "field" And EXName = "class" Then Return FixFoundFieldWhereClassWasExpected()
         If DNName = "class" And EXName = "variable" Then Return FixFoundClassWhereVariableWasExpected()
 
         Return MyBase.FixLine

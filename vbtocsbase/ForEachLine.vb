@@ -83,7 +83,7 @@ Public Class ForEachLine
                 If Not IsNothing(LocalDefinition) Then
                     bRequiresTempLoopVarAndDef = True
 
-                    result.Append(LocalDefinition.Definition.Type.ToCsharp)
+                    result.Append(LocalDefinition.Definition.Type.ToCSharp)
                     result.Append(" " & loopTempName)
                     result.Append(Me.LoopControlVariable.ToCSharp)
                 End If

@@ -96,7 +96,7 @@ Public Class FunctionLine
             End If
 
             If Not IsNothing([Type]) Then
-                result.Append([Type].ToCsharp)
+                result.Append([Type].ToCSharp)
                 If Not IsNothing(ArrayDefinition) Then
                     result.Append(ArrayDefinition.ToCSharp)
                 End If
@@ -115,7 +115,7 @@ Public Class FunctionLine
             Else
                 result.Append(Chr(13) & Chr(10) & "{")
                 If Me.GenerateReturnVariable And Not IsNothing(Type) Then
-                    result.Append(Chr(13) & Chr(10) & Type.ToCsharp & " returnValue;")
+                    result.Append(Chr(13) & Chr(10) & Type.ToCSharp & " returnValue;")
                 End If
             End If
             Return result.ToString

@@ -88,13 +88,13 @@ Public Class IdentifierIndexedCollection
             Dim localIdentifierTokens As SameNamedIdentifierTokenCollection
             Dim identifierToken As Token
             Dim methodLine As RoutineLineAbstract
-            Dim _this As String
-            _this = name.ToUpper
-            If Not Me.Contains(_this) Then
+            Dim upperName As String
+            upperName = name.ToUpper
+            If Not Me.Contains(upperName) Then
                 Return Nothing
             End If
 
-            localIdentifierTokens = CType(Me.Item(_this), SameNamedIdentifierTokenCollection)
+            localIdentifierTokens = CType(Me.Item(upperName), SameNamedIdentifierTokenCollection)
             MethodsNamed = New LogicalLineCollection
 
             ' Collect all routine lines that define this name
@@ -116,13 +116,13 @@ Public Class IdentifierIndexedCollection
             Dim localIdentifierTokens As SameNamedIdentifierTokenCollection
             Dim identifierToken As Token
             Dim methodLine As RoutineLineAbstract
-            Dim _this As String
-            _this = name.ToUpper
-            If Not Me.Contains(_this) Then
+            Dim upperName As String
+            upperName = name.ToUpper
+            If Not Me.Contains(upperName) Then
                 Return Nothing
             End If
 
-            localIdentifierTokens = CType(Me.Item(_this), SameNamedIdentifierTokenCollection)
+            localIdentifierTokens = CType(Me.Item(upperName), SameNamedIdentifierTokenCollection)
 
             ' Get first overridable or must-override routine line that defines this name
             For Each identifierToken In localIdentifierTokens.Contents

@@ -53,16 +53,16 @@ Public Class IntegerToken
     ''' </summary>
     Public Overloads ReadOnly Property Match(ByVal token As String) As Boolean
         Get
-            Dim fVarCharToFirstChar As String
+            Dim unsigned As String
 
             If HasLeadingSign(token) Then
                 If token.Length = 1 Then Return False
-                fVarCharToFirstChar = Right(token, token.Length - 1)
+                unsigned = Right(token, token.Length - 1)
             Else
-                fVarCharToFirstChar = token
+                unsigned = token
             End If
 
-            If IsDigit(Left(fVarCharToFirstChar, 1)) Then
+            If IsDigit(Left(unsigned, 1)) Then
                 If token.IndexOfAny("E.".ToCharArray()) >= 0 Then Return False
 
                 Return True

@@ -94,7 +94,7 @@ Public Class VBFile
 	Public Property AllImportDefinitions() As ArrayList
 		Get
             Dim imd As ImportDefinition
-            Dim aimdS As String
+            Dim projectImport As String
 			' Built on first read and then cached, so later changes to ImportDefinitions or
 			' ProjectFile are not seen until this is set to Nothing. File imports come first, then
 			' project keys. A namespace found in both lists appears twice. ProjectFile must be
@@ -104,8 +104,8 @@ Public Class VBFile
 				For Each imd In ImportDefinitions.Contents
 					m_AllImportDefinitions.Add(CType(imd.TypeName, IdentifierToken).Value)
 				Next
-                For Each aimdS In ProjectFile.ImportDefinitions.Keys
-                    m_AllImportDefinitions.Add(aimdS)
+                For Each projectImport In ProjectFile.ImportDefinitions.Keys
+                    m_AllImportDefinitions.Add(projectImport)
                 Next
 
             End If

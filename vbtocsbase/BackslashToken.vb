@@ -1,7 +1,7 @@
 ''' <summary>
 ''' VB integer division operator "\", emitted as the C# "/" operator.
 ''' </summary>
-Public Class BackslashTokan
+Public Class BackslashToken
     Inherits MathematicalOperatorToken
 
 #Region " Constructors "
