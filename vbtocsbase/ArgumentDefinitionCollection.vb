@@ -37,11 +37,9 @@ Public Class ArgumentDefinitionCollection
   ''' </summary>
   Public Function DefaultValueForArgumentNbr(ByVal nbr As Integer) As String
     Dim ad As ArgumentDefinition
-    Dim strDefaultValue As String
 
     ad = CType(Me.Contents(nbr), ArgumentDefinition)
-    strDefaultValue = ad.DefaultValue()
-    Return strDefaultValue
+    Return ad.DefaultValue()
   End Function
 
   ''' <summary>

@@ -147,23 +147,18 @@ Public Class ProjectPctDoneComputer
         ' This must come before the next line, because the setter grows the lists for a new task
         ' index.
         CurrentTaskNbr = taskNbr
-        TaskPctDone(CurrentTaskNbr) = System.Convert.ToDouble(0)
+        TaskPctDone(CurrentTaskNbr) = 0.0
         CurrentTaskStartTime = Now()
         RaisePctDoneEvent()
     End Sub
 
     Public Function ElapsedTime() As TimeSpan
-        Dim Interval As Long
-        Dim NewTimeSpan As TimeSpan
-        Interval = Now().Ticks - StartTime.Ticks
-        NewTimeSpan = New TimeSpan(Interval)
-        Return NewTimeSpan
+        Return New TimeSpan(Now().Ticks - StartTime.Ticks)
     End Function
 
     Public Function RemainingTime() As TimeSpan
         Dim PctComplete As Double
         Dim RemainingTimeLng As Long
-        Dim NewTimeSpan As TimeSpan
 
         PctComplete = ComputePctDone()
         ' With zero progress, a zero span is returned so the extrapolation never divides by zero.
@@ -172,8 +167,7 @@ Public Class ProjectPctDoneComputer
         ' Remaining time = elapsed × (1 − p) / p. For example, 60 s elapsed at p = 0.25 gives 180
         ' s remaining.
         RemainingTimeLng = CLng((Now.Ticks - StartTime.Ticks) * (1.0 - PctComplete) / PctComplete)
-        NewTimeSpan = New TimeSpan(RemainingTimeLng)
-        Return NewTimeSpan
+        Return New TimeSpan(RemainingTimeLng)
     End Function
 
     Public Sub StartNextTask()

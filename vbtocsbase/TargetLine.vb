@@ -294,10 +294,8 @@ Public Class TargetLine
     Private Function SwitchExpression() As String
         Try
             Dim bracketLoc As Integer
-            Dim te As String
             bracketLoc = InStr(Text, "(")
-            te = ExpressionStartingAt(Mid(Text, bracketLoc + 1))
-            Return te
+            Return ExpressionStartingAt(Mid(Text, bracketLoc + 1))
         Catch ex As Exception
             HandleException(ex)
             Return ""

@@ -32,9 +32,7 @@ Public MustInherit Class TypeLine
     ''' </summary>
     Public Overrides ReadOnly Property ToCSharp() As String
         Get
-            Dim s As String
-            s = ""
-            Return s
+            Return ""
         End Get
     End Property
 End Class
