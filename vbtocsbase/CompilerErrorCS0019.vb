@@ -22,12 +22,12 @@ Public Class CompilerErrorCS0019
 #Region " FixLine "
   Protected Overrides Function FixLine() As String
 
-    Dim text, leftText As String
+    Dim text, textFromColumn As String
     Dim outFormat, op As String
     Dim opIndex As Integer
     Dim startOFfset As Integer
     Dim tokenText As String
-    Dim rightText As String
+    Dim leftOperand As String
     Dim rightStart As Integer
     Dim signOffset As Integer
     Dim parenIndex As Integer
@@ -35,49 +35,48 @@ Public Class CompilerErrorCS0019
     ' The text before the error column is copied unchanged; only the text from the column on is
     ' rewritten.
     text = LineText()
-    leftText = Trim(Mid(text, Column))
+    textFromColumn = Trim(Mid(text, Column))
     outFormat = Left(text, Column - 1)
     op = [Operator]()
     ' Finds the first occurrence of the operator after the column; if it is absent the line
     ' cannot be split, so the base fix applies.
-    opIndex = InStr(leftText, op)
+    opIndex = InStr(textFromColumn, op)
     If opIndex = 0 Then
       Return MyBase.FixLine
     End If
 
-    ' Despite its name, rightText holds the operand before the operator.
-    rightText = Left(leftText, opIndex - 1)
+    leftOperand = Left(textFromColumn, opIndex - 1)
     startOFfset = 0
-    ' For leftText "a + b" and op "+", opIndex is 3 and rightStart is 4.
+    ' For textFromColumn "a + b" and op "+", opIndex is 3 and rightStart is 4.
     rightStart = opIndex + op.Length
     signOffset = 0
     If RightType() = "bool" Then
-      tokenText = Mid(leftText, rightStart, ModMain.BooleanExpressionLength(Mid(leftText, rightStart)))
+      tokenText = Mid(textFromColumn, rightStart, ModMain.BooleanExpressionLength(Mid(textFromColumn, rightStart)))
     Else
-      tokenText = Mid(leftText, rightStart, ModMain.ExpressionLength(Mid(leftText, rightStart)))
+      tokenText = Mid(textFromColumn, rightStart, ModMain.ExpressionLength(Mid(textFromColumn, rightStart)))
     End If
 
-    parenIndex = InStr(rightText, ")")
+    parenIndex = InStr(leftOperand, ")")
 
     If parenIndex <> 0 And Right(tokenText, 1) = "(" Then
       'kludge
-      rightText = Right(rightText, rightText.Length() - parenIndex)
+      leftOperand = Right(leftOperand, leftOperand.Length() - parenIndex)
       outFormat = Left(outFormat, outFormat.Length() - 1)
     End If
 
     Dim rightRemainder As String
     ' Everything after the operand token is kept verbatim: a length of 10, rightStart 4 and a
     ' token length of 3 give the last 4 characters.
-    rightRemainder = Right(leftText, leftText.Length - rightStart - tokenText.Length + 1)
+    rightRemainder = Right(textFromColumn, textFromColumn.Length - rightStart - tokenText.Length + 1)
     ' For matching types, arithmetic operators and & cast both operands to int; other operators
     ' fall back to the base fix.
     If RightType() = LeftType() Then
       If op = "+" Or op = "*" Or op = "/" Or op = "-" Then
-        outFormat = outFormat & "(int) " & rightText & op & " (int) " & tokenText & rightRemainder
+        outFormat = outFormat & "(int) " & leftOperand & op & " (int) " & tokenText & rightRemainder
         Fixed = True
         Return outFormat
       ElseIf op = "&" Then
-        outFormat = outFormat & "(int) " & rightText & op & " (int) " & tokenText & rightRemainder
+        outFormat = outFormat & "(int) " & leftOperand & op & " (int) " & tokenText & rightRemainder
         Fixed = True
         Return outFormat
       Else
@@ -86,36 +85,33 @@ Public Class CompilerErrorCS0019
     End If
     ' MsgBoxStyle values combine as flags, so + becomes bitwise |.
     If LeftType() = "Microsoft.VisualBasic.MsgBoxStyle" And RightType() = "Microsoft.VisualBasic.MsgBoxStyle" And [Operator]() = "+" Then
-      outFormat = outFormat & rightText & " | " & tokenText & rightRemainder
+      outFormat = outFormat & leftOperand & " | " & tokenText & rightRemainder
       Fixed = True
       Return outFormat
     ElseIf LeftType() = "decimal" And RightType() = "float" Then
-      outFormat = outFormat & ConvertToType(Trim(rightText), "double", "decimal") & " " & op & " " & ConvertToType(Trim(tokenText), "double", "float") & rightRemainder
+      outFormat = outFormat & ConvertToType(Trim(leftOperand), "double", "decimal") & " " & op & " " & ConvertToType(Trim(tokenText), "double", "float") & rightRemainder
       Fixed = True
       Return outFormat
     ElseIf LeftType() = "float" And RightType() = "decimal" Then
-      outFormat = outFormat & ConvertToType(Trim(rightText), "double", "float") & " " & op & " " & ConvertToType(Trim(tokenText), "double", "decimal") & rightRemainder
+      outFormat = outFormat & ConvertToType(Trim(leftOperand), "double", "float") & " " & op & " " & ConvertToType(Trim(tokenText), "double", "decimal") & rightRemainder
       Fixed = True
       Return outFormat
     ElseIf LeftType() = "decimal" And RightType() = "double" Then
       ' Only the decimal side is converted; the double operand stays as written.
-      outFormat = outFormat & ConvertToType(Trim(rightText), "double", "decimal") & " " & op & " " & Trim(tokenText) & rightRemainder
+      outFormat = outFormat & ConvertToType(Trim(leftOperand), "double", "decimal") & " " & op & " " & Trim(tokenText) & rightRemainder
       Fixed = True
       Return outFormat
     ElseIf LeftType() = "double" And RightType() = "decimal" Then
-      outFormat = outFormat & Trim(rightText) & " " & op & " " & ConvertToType(Trim(tokenText), "double", "decimal") & rightRemainder
+      outFormat = outFormat & Trim(leftOperand) & " " & op & " " & ConvertToType(Trim(tokenText), "double", "decimal") & rightRemainder
       Fixed = True
       Return outFormat
     Else
 
-      Dim success As Boolean
-      success = False
-
       ' True converts the operand before the operator; false converts the one after it.
       If ConvertToRightType(LeftType(), RightType()) Then
-        outFormat = outFormat & ConvertToType(Trim(rightText), RightType(), LeftType()) & " " & "" & op & " " & "" & Trim(tokenText) & rightRemainder
+        outFormat = outFormat & ConvertToType(Trim(leftOperand), RightType(), LeftType()) & " " & "" & op & " " & "" & Trim(tokenText) & rightRemainder
       Else
-        outFormat = outFormat & Trim(rightText) & " " & "" & op & " " & "" & ConvertToType(Trim(tokenText), LeftType(), RightType()) & rightRemainder
+        outFormat = outFormat & Trim(leftOperand) & " " & "" & op & " " & "" & ConvertToType(Trim(tokenText), LeftType(), RightType()) & rightRemainder
       End If
       Fixed = True
       Return outFormat
@@ -127,23 +123,16 @@ Public Class CompilerErrorCS0019
   ''' right-type check, so int with long returns True.
   ''' </summary>
   Private Function ConvertToRightType(ByVal leftTypeName As String, ByVal rightTypeName As String) As Boolean
-    Dim success As Boolean
-    success = False
-    Dim ConvertRightType As String
-
-    Dim sLeftType As String = LeftType().ToUpper
-    Select Case sLeftType
+    Select Case LeftType().ToUpper
       Case "INT"
-        Dim sRightType3 As String = RightType().ToUpper
-        Select Case sRightType3
+        Select Case RightType().ToUpper
           Case "DOUBLE"
             Return True
           Case "FLOAT"
             Return True
         End Select
       Case "INT16"
-        Dim sRightType2 As String = RightType().ToUpper
-        Select Case sRightType2
+        Select Case RightType().ToUpper
           Case "DOUBLE"
             Return True
           Case "FLOAT"
@@ -152,16 +141,14 @@ Public Class CompilerErrorCS0019
             Return True
         End Select
       Case "LONG"
-        Dim sRightType1 As String = RightType().ToUpper
-        Select Case sRightType1
+        Select Case RightType().ToUpper
           Case "DOUBLE"
             Return True
           Case "FLOAT"
             Return True
         End Select
       Case "SHORT"
-        Dim sRightType As String = RightType().ToUpper
-        Select Case sRightType
+        Select Case RightType().ToUpper
           Case "DOUBLE"
             Return True
           Case "FLOAT"
@@ -170,8 +157,7 @@ Public Class CompilerErrorCS0019
             Return True
         End Select
       Case "FLOAT"
-        Dim sRightType4 As String = RightType().ToUpper
-        Select Case sRightType4
+        Select Case RightType().ToUpper
           Case "DOUBLE"
             Return True
         End Select
@@ -179,8 +165,7 @@ Public Class CompilerErrorCS0019
         Return True
     End Select
 
-    ConvertRightType = RightType().ToUpper
-    Select Case ConvertRightType
+    Select Case RightType().ToUpper
       Case "INT"
         Return True
       Case "INT16"
