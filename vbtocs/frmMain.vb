@@ -158,26 +158,24 @@ Public Class frmMain
     End Sub
 
     Private Sub UpdateTimes()
-        Dim startDisplay As String
+        Dim elapsedDisplay As String
 
 
         Try
             ' startTime is set in ConvertProject before the first progress event, so this is the
             ' time since the current conversion began.
-            Dim TimeCreated As New TimeSpan(Now.Ticks - Me.startTime.Ticks)
+            Dim elapsed As New TimeSpan(Now.Ticks - Me.startTime.Ticks)
 
 
-            Dim ltime As System.TimeSpan
-            ltime = TimeCreated
-            startDisplay = ltime.ToString()
+            elapsedDisplay = elapsed.ToString()
             ' TimeSpan.ToString gives "hh:mm:ss" plus ".fffffff" when there is a fractional part,
             ' so keeping the first 8 characters drops the fraction. For example,
             ' "00:01:23.4567890" becomes "00:01:23".
-            If startDisplay.Length >= 8 Then
-                startDisplay = Mid(startDisplay, 1, 8)
+            If elapsedDisplay.Length >= 8 Then
+                elapsedDisplay = Mid(elapsedDisplay, 1, 8)
             End If
 
-            Me.sbpElapsedTime.Text = "Elapsed: " & startDisplay
+            Me.sbpElapsedTime.Text = "Elapsed: " & elapsedDisplay
 
 
         Catch ex As Exception
