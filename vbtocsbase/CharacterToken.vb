@@ -37,8 +37,8 @@ Public Class CharacterToken
             ' An apostrophe and a backslash are escaped as C# char literals require. Anything else
             ' is wrapped unchanged, so "a" gives 'a'.
             Select Case Me.Value
-                Case Chr(34) & Chr(34)
-                    Return "'\" & Chr(34) & "'"
+                Case DOUBLE_QUOTE & DOUBLE_QUOTE
+                    Return "'\" & DOUBLE_QUOTE & "'"
                 Case "'"
                     Return "'\''"
                 Case "\"

@@ -340,9 +340,9 @@ Public MustInherit Class CompilerError
            Select Case toType.ToUpper()
                Case "STRING"
                    If IsNumeric(exp) Then
-                       Return Chr(34) & exp & Chr(34)
+                       Return DOUBLE_QUOTE & exp & DOUBLE_QUOTE
                    ElseIf exp.Length = 3 AndAlso (Left(exp, 1) = "'" And Right(exp, 1) = "'") Then
-                       Return Chr(34) & Mid(exp, 2, 1) & Chr(34)
+                       Return DOUBLE_QUOTE & Mid(exp, 2, 1) & DOUBLE_QUOTE
                    Else
                        Return "System.Convert.ToString(" & exp & ")"
                    End If
@@ -358,7 +358,7 @@ Public MustInherit Class CompilerError
                Case "CHAR"
                    If IsNumeric(exp) Then
                        Return "(char) " & exp
-                   ElseIf exp.Length = 3 AndAlso (Left(exp, 1) = Chr(34) And Right(exp, 1) = Chr(34)) Then
+                   ElseIf exp.Length = 3 AndAlso (Left(exp, 1) = DOUBLE_QUOTE And Right(exp, 1) = DOUBLE_QUOTE) Then
                        Return "'" & Mid(exp, 2, 1) & "'"
                    Else
                        Return "System.Convert.ToChar(" & exp & ")"

@@ -38,7 +38,7 @@ Public Class ExternalSourceLine
 #Region "To C#"
     Public Overrides ReadOnly Property ToCSharp() As String
         Get
-            Return "#line " & CStr(ExternalLineNumber) & " " & Chr(34) & Path & Chr(34)
+            Return "#line " & CStr(ExternalLineNumber) & " " & DOUBLE_QUOTE & Path & DOUBLE_QUOTE
         End Get
     End Property
 #End Region

@@ -113,9 +113,9 @@ Public Class FunctionLine
             If Modifiers.IsMustOverride Or IsInterfaceMemberLine Or Me.IsExternalRoutine Then
                 result.Append(";")
             Else
-                result.Append(Chr(13) & Chr(10) & "{")
+                result.Append(vbCrLf & "{")
                 If Me.GenerateReturnVariable And Not IsNothing(Type) Then
-                    result.Append(Chr(13) & Chr(10) & Type.ToCSharp & " returnValue;")
+                    result.Append(vbCrLf & Type.ToCSharp & " returnValue;")
                 End If
             End If
             Return result.ToString

@@ -64,9 +64,8 @@ Public Class RegionLine
 #Region "Code Generation"
     Public Overrides ReadOnly Property ToCSharp() As String
         Get
-            ' Chr(34) is the double quote, so the region name is written inside quotes after
-            ' "#region".
-            Return "#region " & Chr(34) & Me.RegionString & Chr(34)
+            ' The region name is written inside double quotes after "#region".
+            Return "#region " & DOUBLE_QUOTE & Me.RegionString & DOUBLE_QUOTE
         End Get
     End Property
 

@@ -9,7 +9,7 @@ Public Class WithTokenCollection
 
     ''' <summary>
     ''' Joins the token values with no separators between them. String tokens get double quotes
-    ''' (Chr(34)) around their Value. An empty collection gives an empty string.
+    ''' around their Value. An empty collection gives an empty string.
     ''' </summary>
     Public Function AsPrefix() As String
         Dim currentToken As Token
@@ -17,7 +17,7 @@ Public Class WithTokenCollection
 
         For Each currentToken In Contents
             If currentToken.IsStringToken Then
-                result += Chr(34) + currentToken.Value + Chr(34)
+                result += DOUBLE_QUOTE + currentToken.Value + DOUBLE_QUOTE
             Else
                 result += currentToken.Value
             End If
